@@ -43,5 +43,26 @@ Namespace My
                 Return defaultInstance
             End Get
         End Property
+
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(), _
+         Global.System.Configuration.DefaultSettingValueAttribute("Cliente")> _
+        Public ReadOnly Property tipo() As String
+            Get
+                Return CType(Me("tipo"), String)
+            End Get
+        End Property
     End Class
+End Namespace
+
+Namespace My
+
+    <Global.Microsoft.VisualBasic.HideModuleNameAttribute()> _
+    Friend Module MySettingsProperty
+
+        Friend ReadOnly Property Settings() As Global.PRINELIA.My.MySettings
+            Get
+                Return Global.PRINELIA.My.MySettings.Default
+            End Get
+        End Property
+    End Module
 End Namespace
