@@ -329,10 +329,8 @@ Public Class frm_config
 
                     strsql = "Select Count(ped_numero) as ped_numero From pedidos Where ped_cli = ?"
                     objcmd = New OleDb.OleDbCommand(strsql, conn)
-                    ' pedidos.ped_cli is matched against the login with its first character
-                    ' dropped, converted to a number: "c0123" becomes 123. If the rest is not
-                    ' numeric, CDbl raises and the delete is abandoned.
-                    objcmd.Parameters.AddWithValue("@ped_cli", CDbl(Mid(txt_login.Text, 2)))
+                    ' pedidos.ped_cli holds the client's con_id.
+                    objcmd.Parameters.AddWithValue("@ped_cli", CLng(txt_codigo.Text))
                     i = objcmd.ExecuteScalar
                     If i > 0 Then
                         MessageBox.Show("No se puede eliminar. Ese cliente tiene registrado varios pedidos", "Eliminando configuración", MessageBoxButtons.OK, MessageBoxIcon.Warning)

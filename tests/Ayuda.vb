@@ -7,12 +7,19 @@ Imports System.Reflection
 ''' What the tests share: a fresh database from the shipped schema, the program's own start, and
 ''' answers to the modal boxes the screens open, so that no test waits on one.
 ''' </summary>
-Public Module Ayuda
+Friend Module Ayuda
     Public ReadOnly Carpeta As String = AppDomain.CurrentDomain.BaseDirectory
     ' Text of each box answered, in order.
     Public ReadOnly Vistos As New List(Of String)
     Private ReadOnly respuestas As New Queue(Of Object)
     Private WithEvents reloj As New Timer With {.Interval = 50}
+
+    ' The program's default form instances (My.Forms).
+    Public ReadOnly Property Formas As Global.PRINELIA.My.MyProject.MyForms
+        Get
+            Return Global.PRINELIA.My.MyProject.Forms
+        End Get
+    End Property
 
     Public Sub BaseNueva()
         Environment.CurrentDirectory = Carpeta
@@ -56,10 +63,15 @@ Public Module Ayuda
     Public Function Arrancar() As frm_main
         Dim app As New Global.PRINELIA.My.MyApplication
         GetType(Global.PRINELIA.My.MyApplication).GetMethod("OnCreateMainForm", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(app, Nothing)
-        Global.PRINELIA.My.MyProject.Forms.frm_main.Show()
+        Formas.frm_main.Show()
         Application.DoEvents()
-        Return Global.PRINELIA.My.MyProject.Forms.frm_main
+        Return Formas.frm_main
     End Function
+
+    ' Raises a control's event as the user's action would, through its protected On... method.
+    Public Sub Disparar(ByVal c As Object, ByVal evento As String, ByVal e As EventArgs)
+        c.GetType().GetMethod("On" & evento, BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, {e.GetType()}, Nothing).Invoke(c, {e})
+    End Sub
 
     ''' <summary>
     ''' Queues answers for the next boxes: a DialogResult for a message box, a String for an input
