@@ -568,7 +568,7 @@ Partial Public Class frm_pedido
                                          & " From pedidos Inner Join productos On (productos.pro_id = pedidos.ped_prod And pedidos.ped_cli = " & frm_main.cliente _
                                          & " And pedidos.ped_numero = ?)" _
                                          & " Inner Join lineas On productos.pro_lin = lineas.lin_id" _
-                                         & " Where " & SQL_C _
+                                         & " Where ((" & SQL_C _
                                          & " And (lineas.lin_descrip = ?)))" _
                                          & " Order By Iif(IsNumeric(Mid(productos.pro_descrip, 1, 1)) = 1, 'zz' + productos.pro_descrip, productos.pro_descrip)"
                                 Else
@@ -582,7 +582,7 @@ Partial Public Class frm_pedido
                                          & " From pedidos Inner Join productos On (productos.pro_id = pedidos.ped_prod And pedidos.ped_cli = " & frm_main.cliente _
                                          & " And pedidos.ped_numero = ?)" _
                                          & " Inner Join lineas On productos.pro_lin = lineas.lin_id" _
-                                         & " Where " & SQL_C _
+                                         & " Where ((" & SQL_C _
                                          & " And (lineas.lin_descrip = ?)" _
                                          & " And (productos.pro_cant > 0)))" _
                                          & " Order By Iif(IsNumeric(Mid(productos.pro_descrip, 1, 1)) = 1, 'zz' + productos.pro_descrip, productos.pro_descrip)"
@@ -595,7 +595,7 @@ Partial Public Class frm_pedido
                                          & " From pedidos Inner Join productos On (productos.pro_id = pedidos.ped_prod And pedidos.ped_cli = " & frm_main.cliente _
                                          & " And pedidos.ped_numero = ?)" _
                                          & " Inner Join lineas On productos.pro_lin = lineas.lin_id" _
-                                         & " Where " & SQL_C _
+                                         & " Where ((" & SQL_C _
                                          & " And (lineas.lin_descrip = ?)" _
                                          & " And (productos.pro_cant > 0)))" _
                                          & " Order By Iif(IsNumeric(Mid(productos.pro_descrip, 1, 1)) = 1, 'zz' + productos.pro_descrip, productos.pro_descrip)"
@@ -638,7 +638,7 @@ Partial Public Class frm_pedido
                                      & " From pedidos Right Outer Join productos On (productos.pro_id = pedidos.ped_prod And pedidos.ped_cli = " & frm_main.cliente _
                                      & " And pedidos.ped_numero = ?)" _
                                      & " Inner Join lineas On productos.pro_lin = lineas.lin_id" _
-                                     & " Where " & SQL_C _
+                                     & " Where ((" & SQL_C _
                                      & " And (lineas.lin_descrip = ?)" _
                                      & " And (productos.pro_cant > 0)))" _
                                      & " Order By Iif(IsNumeric(Mid(productos.pro_descrip, 1, 1)) = 1, 'zz' + productos.pro_descrip, productos.pro_descrip)"

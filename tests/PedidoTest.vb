@@ -1,0 +1,128 @@
+<TestFixture>
+Public Class PedidoTest
+    Private main As frm_main
+    Private ped As frm_pedido
+
+    <SetUp>
+    Public Sub Preparar()
+        BaseNueva()
+        Sql("Insert Into config (con_nombre, con_server, con_login, con_pass, con_dirped, con_dpp, con_corre, con_insta, con_pasivo) Values ('UNO', '127.0.0.1', 'c1234', '', '/pedidos/', 10, '000001', '001', 1)")
+        Sql("Insert Into lineas Values ('1', 'JABONES'), ('2', 'CREMAS')")
+        ' id, descrip, stock, empaque, precio, iva, min, max, mul, tipo, combo, linea, fecha
+        For Each p In {({"P1", "JABON AZUL", 50, "C-12", 10.0, 16.0, 0, 0, 0, 1, 0, "1", Date.Now.AddDays(-1)}),
+                       ({"P2", "CREMA ROSA", 100, "C-1", 20.0, 0.0, 6, 0, 0, 2, 0, "2", Date.Now.AddDays(-30)}),
+                       ({"P3", "1 COMBO CREMAS", 8, "C-12", 5.0, 0.0, 0, 10, 2, 2, 1, "2", Date.Now.AddDays(-30)}),
+                       ({"P4", "JABON SIN STOCK", 0, "", 1.0, 0.0, 0, 0, 0, 1, 0, "1", Date.Now.AddDays(-30)})}
+            Sql("Insert Into productos (pro_id, pro_descrip, pro_cant, pro_umanejo, pro_precio, pro_iva, pro_minvtaxped, pro_maxvtamen, pro_multvta, pro_tipo, pro_combo, pro_lin, pro_fechauc, pro_ean, pro_regulado) Values (?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, 'E' || ?, 0)",
+                p(0), p(1), p(2), p(3), p(4), p(5), p(6), p(7), p(8), p(9), p(10), p(11), CDate(p(12)).ToString("yyyy-MM-dd HH:mm:ss"), p(0))
+        Next
+        main = Arrancar()
+        main.actualizado = True
+        main.mnu_pedido.PerformClick()
+        ped = Formas.frm_pedido
+    End Sub
+
+    Private Function Productos() As String()
+        Return ped.dg_productos.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(1).Value)).ToArray()
+    End Function
+
+    Private Sub Pedir(ByVal producto As String, ByVal cantidad As Object)
+        Dim fila = Array.IndexOf(Productos(), producto)
+        ped.dg_productos.Rows(fila).Cells(0).Value = cantidad
+        Disparar(ped.dg_productos, "CellEndEdit", New DataGridViewCellEventArgs(0, fila))
+    End Sub
+
+    <Test>
+    Public Sub AbreConNumeroLineasYProductosConExistencia()
+        Assert.That(ped.Visible)
+        Assert.That(main.openPedido)
+        Assert.That(ped.txt_pedido.Text, [Is].EqualTo("C001000001"))
+        Assert.That(Valor("Select con_corre From config"), [Is].EqualTo("000002"))
+        Assert.That(ped.cmb_lineas.Items.Cast(Of String).Skip(3), [Is].EqualTo({"CREMAS", "JABONES"}))
+        Assert.That(Productos(), [Is].EqualTo({"P3", "P2", "P1"}))
+        Assert.That(Vistos, [Is].Empty)
+    End Sub
+
+    <Test>
+    Public Sub FiltraPorLineaCombosBusquedaTipoYRecientes()
+        ped.cmb_lineas.SelectedItem = "JABONES"
+        Assert.That(Productos(), [Is].EqualTo({"P1"}))
+        ped.cmb_lineas.SelectedItem = "<Combos>"
+        Assert.That(Productos(), [Is].EqualTo({"P3"}))
+        ped.cmb_lineas.SelectedItem = "<Últimos ingresos (5 días)>"
+        Assert.That(Productos(), [Is].EqualTo({"P1"}))
+        ped.cargar("<Todos>", "rosa")
+        Assert.That(Productos(), [Is].EqualTo({"P2"}))
+        ped.cargar("<Todos>", "EP3")
+        Assert.That(Productos(), [Is].EqualTo({"P3"}))
+        ped.cmb_lineas.SelectedItem = "<Todos>"
+        ped.cmb_tipo.SelectedItem = "Cremas"
+        Assert.That(Productos(), [Is].EqualTo({"P3", "P2"}))
+        ped.rdb_misc.Checked = True
+        Assert.That(Productos(), [Is].EqualTo({"P1"}))
+        ped.rdb_todos.Checked = True
+        Pedir("P2", 6)
+        ped.chb_pedido.Checked = True
+        Assert.That(Productos(), [Is].EqualTo({"P2"}))
+        ped.cmb_lineas.SelectedItem = "CREMAS"
+        Assert.That(Productos(), [Is].EqualTo({"P2"}))
+        Assert.That(Vistos, [Is].Empty)
+    End Sub
+
+    <Test>
+    Public Sub GuardaLineaDescuentaExistenciaYTotaliza()
+        Pedir("P1", 3)
+        Assert.That(Valor("Select pro_cant From productos Where pro_id = 'P1'"), [Is].EqualTo(47))
+        Assert.That(Valor("Select ped_cant || '|' || ped_total || '|' || ped_pp || '|' || ped_iva || '|' || ped_enviado From pedidos"), [Is].EqualTo("3|30.0|3.0|4.32|0"))
+        Assert.That(CDate(Valor("Select ped_fcre From pedidos")), [Is].EqualTo(Date.Now).Within(1).Minutes)
+        Assert.That(ped.txt_unidades.Text & " " & ped.txt_renglones.Text & " " & ped.txt_total.Text, [Is].EqualTo("3 1 31.32"))
+        Pedir("P1", 5)
+        Assert.That(Valor("Select pro_cant From productos Where pro_id = 'P1'"), [Is].EqualTo(45))
+        Pedir("P1", "0")
+        Assert.That(Valor("Select Count(*) From pedidos"), [Is].EqualTo(0))
+        Assert.That(Valor("Select pro_cant From productos Where pro_id = 'P1'"), [Is].EqualTo(50))
+        Assert.That(Vistos, [Is].Empty)
+    End Sub
+
+    <Test>
+    Public Sub ReglasDeExistencia()
+        Responder(DialogResult.OK)
+        Pedir("P2", 2)
+        Assert.That(Vistos, [Is].EqualTo({"El producto requiere un mínimo de venta de 6 unid."}))
+        Assert.That(Valor("Select ped_cant From pedidos Where ped_prod = 'P2'"), [Is].EqualTo(6))
+        Vistos.Clear()
+        Responder(DialogResult.OK)
+        Pedir("P3", 3)
+        Assert.That(Vistos, [Is].EqualTo({"El producto se vende por múltiplos de 2"}))
+        Assert.That(Valor("Select ped_cant From pedidos Where ped_prod = 'P3'"), [Is].EqualTo(2))
+        ' Of a maximum of 10: 3 controlled and 4 sent in the last days leave 3.
+        Sql("Insert Into controlados Values ('P3', 3)")
+        Sql("Insert Into pedidos (ped_cli, ped_numero, ped_prod, ped_cant, ped_enviado, ped_fenv) Values (?, 'C001000000', 'P3', 4, 1, ?)", main.cliente, Date.Now.AddDays(-2).ToString("yyyy-MM-dd HH:mm:ss"))
+        Vistos.Clear()
+        Responder(DialogResult.OK)
+        Pedir("P3", 4)
+        Assert.That(Vistos, [Is].EqualTo({"Sólo disponible 3 unidades"}))
+        Assert.That(Valor("Select ped_cant From pedidos Where ped_prod = 'P3' And ped_enviado = 0"), [Is].EqualTo(2))
+        Vistos.Clear()
+        Responder(DialogResult.No, DialogResult.OK)
+        Pedir("P1", 60)
+        Assert.That(Vistos, [Is].EqualTo({"Cantidad excedida"}))
+        Assert.That(Valor("Select Count(*) From pedidos Where ped_prod = 'P1'"), [Is].EqualTo(0))
+    End Sub
+
+    <Test>
+    Public Sub TotalesConFallasYLimpiarDevuelveElNumero()
+        Pedir("P2", 10)
+        Sql("Update productos Set pro_cant = -4 Where pro_id = 'P2'")
+        main.type = "Cliente"
+        ped.chb_fallas.Checked = True
+        Assert.That(ped.txt_unidades.Text & " " & ped.txt_renglones.Text & " " & ped.txt_bruto.Text, [Is].EqualTo("6 0 120.00"))
+        ped.chb_fallas.Checked = False
+        Assert.That(ped.txt_bruto.Text, [Is].EqualTo("200.00"))
+        Sql("Delete From pedidos")
+        ped.btn_clean.PerformClick()
+        Assert.That(ped.txt_pedido.Text, [Is].EqualTo("C001000001"))
+        Assert.That(Valor("Select con_corre From config"), [Is].EqualTo("000002"))
+        Assert.That(Vistos, [Is].Empty)
+    End Sub
+End Class
