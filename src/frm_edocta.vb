@@ -104,7 +104,7 @@ Public Class frm_edocta
             Dim oXL As Type
             ' The ProgID is checked before New Excel.Application so that a machine without Excel
             ' gets a message instead of a COM error.
-            oXL = Type.GetTypeFromProgID("Excel.Application")
+            oXL = If(Type.GetType("Mono.Runtime") Is Nothing, Type.GetTypeFromProgID("Excel.Application"), GetType(Microsoft.Office.Interop.Excel.Application))
             If oXL Is Nothing Then
                 MessageBox.Show("Por favor, instale Microsoft Excel.")
                 Exit Sub

@@ -50,7 +50,7 @@ Public Class frm_parametros
             Dim reg As Integer = 0
             Dim SQLStat As String = ""
             '********* Excel *********
-            Dim objExcelConn As Type = Type.GetTypeFromProgID("Excel.Application") ' Como VBA pero creando la conexión con la aplicación
+            Dim objExcelConn As Type = If(Type.GetType("Mono.Runtime") Is Nothing, Type.GetTypeFromProgID("Excel.Application"), GetType(Microsoft.Office.Interop.Excel.Application)) ' Como VBA pero creando la conexión con la aplicación
             If objExcelConn Is Nothing Then
                 MessageBox.Show("Por favor, instale Microsoft Excel.")
                 Exit Sub

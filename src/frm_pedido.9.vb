@@ -18,7 +18,7 @@ Partial Public Class frm_pedido
             fila = 7
             ' Returns Nothing when Excel is not registered, which is checked before any COM object
             ' is created.
-            tipo = Type.GetTypeFromProgID("Excel.Application")
+            tipo = If(Type.GetType("Mono.Runtime") Is Nothing, Type.GetTypeFromProgID("Excel.Application"), GetType(Microsoft.Office.Interop.Excel.Application))
             If tipo Is Nothing Then
                 MessageBox.Show("Por favor, instale Microsoft Excel.")
             Else

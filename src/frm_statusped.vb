@@ -91,7 +91,7 @@ Public Class frm_statusped
             Dim fila_det As Integer = 2
             ' GetTypeFromProgID returns Nothing when Excel is not registered, so this is checked
             ' before any Interop object is created.
-            Dim appType As Type = appType.GetTypeFromProgID("Excel.Application")
+            Dim appType As Type = If(Type.GetType("Mono.Runtime") Is Nothing, Type.GetTypeFromProgID("Excel.Application"), GetType(Microsoft.Office.Interop.Excel.Application))
 
             If appType Is Nothing Then
                 MessageBox.Show("Por favor, instale Microsoft Excel.")
