@@ -58,6 +58,8 @@ Namespace EnterpriseDT.Net.Ftp
             cliente.Config.DataConnectionType = If(ConnectMode = FTPConnectMode.ACTIVE, FtpDataConnectionType.PORT, FtpDataConnectionType.PASV)
             cliente.Config.DownloadDataType = If(TransferType = FTPTransferType.BINARY, FtpDataType.Binary, FtpDataType.ASCII)
             cliente.Config.UploadDataType = cliente.Config.DownloadDataType
+            ' The program reaches the shared folders with paths such as "../../pedidos/".
+            cliente.Config.SanitizeTraversal = False
             cliente.Connect()
         End Sub
 
