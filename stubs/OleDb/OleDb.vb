@@ -90,10 +90,10 @@ Namespace Global.System.Data.OleDb
             Me.Connection = connection
         End Sub
 
+        ' Nothing when no row comes back, DBNull for a Null in a row.
         Public Function ExecuteScalar() As Object
-            Using cmd = Preparar()
-                Dim valor = cmd.ExecuteScalar()
-                Return If(valor Is DBNull.Value AndAlso Not TieneFilas(cmd), Nothing, valor)
+            Using cmd = Preparar(), lector = cmd.ExecuteReader()
+                Return If(lector.Read(), lector.GetValue(0), Nothing)
             End Using
         End Function
 
@@ -116,13 +116,6 @@ Namespace Global.System.Data.OleDb
                 cmd.Parameters.Add(New SqliteParameter With {.Value = v})
             Next
             Return cmd
-        End Function
-
-        ' ExecuteScalar answers Nothing when no row comes back, DBNull for a Null in a row.
-        Private Shared Function TieneFilas(ByVal cmd As SqliteCommand) As Boolean
-            Using lector = cmd.ExecuteReader()
-                Return lector.Read()
-            End Using
         End Function
     End Class
 
