@@ -90,8 +90,13 @@ Friend Module Ayuda
             Dim r As Object = If(respuestas.Count > 0, respuestas.Dequeue(), DialogResult.OK)
             Vistos.Add(Texto(f))
             If TypeOf r Is String Then
-                Dim caja = Controles(f).OfType(Of TextBox)().First()
+                ' Mono's file dialog takes the name in a combo box and reads it on its Open button.
+                Dim caja = Controles(f).FirstOrDefault(Function(c) TypeOf c Is TextBox OrElse TypeOf c Is ComboBox AndAlso CType(c, ComboBox).DropDownStyle = ComboBoxStyle.DropDown)
                 caja.Text = CStr(r)
+                If f.AcceptButton IsNot Nothing Then
+                    f.AcceptButton.PerformClick()
+                    Return
+                End If
                 r = DialogResult.OK
             End If
             f.DialogResult = CType(r, DialogResult)

@@ -125,4 +125,21 @@ Public Class PedidoTest
         Assert.That(Valor("Select con_corre From config"), [Is].EqualTo("000002"))
         Assert.That(Vistos, [Is].Empty)
     End Sub
+
+    <Test>
+    Public Sub CargaArchivoConRechazosYGeneraFallas()
+        Sql("Insert Into codbarras Values ('P3', 'B3')")
+        Dim archivo = IO.Path.Combine(Carpeta, "carga.txt")
+        IO.File.WriteAllLines(archivo, {"P1" & vbTab & "3", "EP2" & vbTab & "6", "B3" & vbTab & "10", "", "XX" & vbTab & "2", "P4" & vbTab & "1", "P1" & vbTab & "dos", "P2" & vbTab & "40000"})
+        Responder(archivo)
+        ped.btn_cargaped.PerformClick()
+        Assert.That(Valor("Select group_concat(ped_prod || ':' || ped_cant) From (Select * From pedidos Order By ped_prod)"), [Is].EqualTo("P1:3,P2:6,P3:8"))
+        Assert.That(Valor("Select pro_cant From productos Where pro_id = 'P3'"), [Is].EqualTo(0))
+        Assert.That(ped.chb_pedido.Checked And ped.btn_rechazo.Enabled)
+        Dim rechazos = ped.dg_rechazo.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).Select(Function(r) String.Join("|", r.Cells.Cast(Of DataGridViewCell).Select(Function(c) Convert.ToString(c.Value)))).ToArray()
+        Assert.That(rechazos, [Is].EqualTo({"B3|1 COMBO CREMAS|2|Existencia incompleta", "XX||2|No existe", "P4|JABON SIN STOCK|1|Sin existencia", "P1||dos|Cantidad incorrecta", "P2||40000|Cantidad incorrecta"}))
+        ped.btn_rechazo.PerformClick()
+        ped.btn_generar.PerformClick()
+        Assert.That(IO.File.ReadAllLines(IO.Path.Combine(Carpeta, "cargaFALLA.txt")), [Is].EqualTo({"C?digo" & vbTab & "Producto" & vbTab & "Cantidad" & vbTab & "Observaciones"}.Concat(rechazos.Select(Function(r) r.Replace("|", vbTab)))))
+    End Sub
 End Class
