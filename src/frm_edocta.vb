@@ -332,9 +332,12 @@ Public Class frm_edocta
                     saldo = CDec(linea)
 
                     ' Both dates must match this exact pattern, including an AM/PM designator.
-                    ' They are stored in the grid as "dd-MM-yyyy" text, not as dates.
-                    dg_cuentas.Rows.Add(tipo, numero, Date.ParseExact(fecha, "M/d/yyyy H:mm:ss tt", CultureInfo.InvariantCulture).ToString("dd-MM-yyyy"), _
+                    ' They are stored in the grid as "dd-MM-yyyy" text, not as dates. The row gets its
+                    ' values before it is added, because Mono's Rows.Add(values) paints it empty first.
+                    Dim fila As New DataGridViewRow
+                    fila.CreateCells(dg_cuentas, tipo, numero, Date.ParseExact(fecha, "M/d/yyyy H:mm:ss tt", CultureInfo.InvariantCulture).ToString("dd-MM-yyyy"), _
                                          Date.ParseExact(vence, "M/d/yyyy H:mm:ss tt", CultureInfo.InvariantCulture).ToString("dd-MM-yyyy"), monto, saldo)
+                    dg_cuentas.Rows.Add(fila)
 
                     ' Clearing the selection keeps the selection highlight from hiding the row
                     ' colour.

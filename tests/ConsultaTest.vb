@@ -22,7 +22,7 @@ Public Class ConsultaTest
         Formas.frm_pedido.btn_pedido.PerformClick()
         Dim con = Formas.frm_conpedido
         Assert.That(con.dg_conpedido.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells(0).Value & " " & r.Cells(2).Value & " " & r.Cells(4).Value),
-                    [Is].EqualTo({"C001000001 60.00 02-11-2026 10:00 AM", "C001000002 10.00 20-11-2026 06:30 PM", "C001000003 30.00 "}))
+                    [Is].EqualTo({"C001000001 60.00 02-11-2026 10:00 a. m.", "C001000002 10.00 20-11-2026 06:30 p. m.", "C001000003 30.00 "}))
         con.dg_conpedido.Rows(0).Selected = True
         Responder(DialogResult.OK)
         con.btn_del.PerformClick()

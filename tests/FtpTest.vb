@@ -72,4 +72,90 @@ Public Class FtpTest
         Assert.That(Vistos.Last(), Does.StartWith("ATENCIÓN: El pedido 'NO' fue enviado."))
         Assert.That(Valor("Select ped_enviado From pedidos"), [Is].EqualTo(0))
     End Sub
+
+    <Test>
+    Public Sub PedidoDePruebaConSuClave()
+        Arrancar_servidor()
+        Responder("1", DialogResult.OK)
+        Disparar(Formas.frm_pedido, "KeyDown", New KeyEventArgs(Keys.F11))
+        Assert.That(Vistos.Last(), [Is].EqualTo("Clave de envío inconrrecta. Intente de nuevo"))
+        Responder("2424527", DialogResult.OK, DialogResult.OK)
+        Disparar(Formas.frm_pedido, "KeyDown", New KeyEventArgs(Keys.F11))
+        Assert.That(Vistos.Last(), [Is].EqualTo("El pedido de prueba fue enviado con éxito"))
+        Assert.That(IO.File.ReadAllLines(IO.Path.Combine(raiz, "pedidos", "1234P888000001.txt")), [Is].EqualTo({"D000 P888000001", "D001 P1", "D002 1", "D003 JABON", "D004 PEDIDO DE PRUEBA, NO DESPACHAR!!!"}))
+    End Sub
+
+    <Test>
+    Public Sub CerrarElPedidoSubeLasEstadisticas()
+        Arrancar_servidor()
+        Formas.frm_pedido.Close()
+        Assert.That(IO.File.ReadAllText(IO.Path.Combine(raiz, "stats")), Does.Match("^C\|[0-9.]+\|S\|1234\|[0-9]{8} [0-9]{6}\s*$"))
+        Assert.That(main.Panel1.Visible, [Is].False)
+    End Sub
+
+    <Test>
+    Public Sub DatosDelClienteSeValidanYSeSuben()
+        Arrancar_servidor()
+        Dim local = IO.Path.Combine(Carpeta, "EdoCta", "c1234")
+        IO.Directory.CreateDirectory(local)
+        IO.File.WriteAllText(IO.Path.Combine(local, "datos.txt"), "a@b.com|4141234567|4247654321" & vbCrLf)
+        main.mnu_datos.PerformClick()
+        With Formas.frm_datos
+            Assert.That({ .txt_email.Text, .txt_tipcelcli.Text, .txt_celcli.Text, .txt_tipcelvend.Text, .txt_celvend.Text}, [Is].EqualTo({"a@b.com", "414", "1234567", "424", "7654321"}))
+            For Each caso In {({"txt_email", "a@b", "Debe indicar un e-mail válido"}), ({"txt_celvend", "", "Todos los campos son obligatorios"}),
+                              ({"txt_celcli", "123456", "Los códigos de telefonía son de 3 caracteres y los números de 7 caracteres"}),
+                              ({"txt_tipcelcli", "421", "Debe indicar un código de telefonía válido"}), ({"txt_tipcelvend", "111", "Debe indicar un código de telefonía válido"})}
+                Dim caja = .Controls.Find(caso(0), True)(0)
+                Dim antes = caja.Text
+                caja.Text = caso(1)
+                Responder(DialogResult.OK)
+                .btn_up.PerformClick()
+                Assert.That(Vistos.Last(), [Is].EqualTo(caso(2)))
+                caja.Text = antes
+            Next
+            .txt_celcli.Text = "7654321"
+            .btn_up.PerformClick()
+        End With
+        Assert.That(IO.File.ReadAllText(IO.Path.Combine(raiz, "datos.txt")), [Is].EqualTo("a@b.com|4147654321|4247654321" & Environment.NewLine))
+        Assert.That(Vistos.Count, [Is].EqualTo(5))
+    End Sub
+
+    <Test>
+    Public Sub EstadoDeCuentaSeDescargaConSusColores()
+        Arrancar_servidor()
+        main.mnu_edocta.PerformClick()
+        Dim edo = Formas.frm_edocta
+        Responder(DialogResult.Yes, DialogResult.OK)
+        edo.btn_actu.PerformClick()
+        Assert.That(Vistos.Last(), [Is].EqualTo("No tiene ningún archivo de estado de cuenta"))
+        Dim fecha = Function(d As Integer) Date.Today.AddDays(d).AddHours(10).ToString("M/d/yyyy H:mm:ss tt", Globalization.CultureInfo.InvariantCulture)
+        IO.File.WriteAllLines(IO.Path.Combine(raiz, "edocta.txt"), {"F001|" & fecha(-40) & "|" & fecha(-10) & "|FAC|100.50|0|0|100.50", "C002|" & fecha(-40) & "|" & fecha(-10) & "|CHD|20|0|0|20",
+                                                                    "F003|" & fecha(-20) & "|" & fecha(-2) & "|FAC|30|0|0|30", "F004|" & fecha(-1) & "|" & fecha(20) & "|FAC|40|0|0|40"})
+        Responder(DialogResult.Yes)
+        edo.btn_actu.PerformClick()
+        Dim filas = edo.dg_cuentas.Rows.Cast(Of DataGridViewRow)
+        Assert.That(filas.Select(Function(r) r.Cells(0).Value & " " & r.Cells(1).Value & " " & r.Cells(3).Value & " " & r.Cells(4).Value),
+                    [Is].EqualTo({"FAC F001 " & Date.Today.AddDays(-10).ToString("dd-MM-yyyy") & " 100.50", "CHD C002 " & Date.Today.AddDays(-10).ToString("dd-MM-yyyy") & " 20",
+                                  "FAC F003 " & Date.Today.AddDays(-2).ToString("dd-MM-yyyy") & " 30", "FAC F004 " & Date.Today.AddDays(20).ToString("dd-MM-yyyy") & " 40"}))
+        ' Formatting a cell colours its row.
+        Assert.That(filas.Select(Function(r) r.Cells(0).FormattedValue), Has.None.Null)
+        Assert.That(filas.Select(Function(r) r.Cells(5).Style.BackColor), [Is].EqualTo({Drawing.Color.FromArgb(255, 233, 233), Drawing.Color.FromArgb(255, 200, 200), Drawing.Color.LemonChiffon, Drawing.Color.FromArgb(220, 252, 222)}))
+        Assert.That(edo.lbl_porc.Text, [Is].EqualTo("100 %"))
+        Assert.That(Vistos.Count, [Is].EqualTo(3))
+    End Sub
+
+    <Test>
+    Public Sub EstadoDePedidosOcultaAlClienteLasLineasDeVendedoresYOficina()
+        Arrancar_servidor()
+        IO.File.WriteAllLines(IO.Path.Combine(raiz, "status.txt"), {"C001000001|F0001|02-Nov-2026|10:00 AM", "V001000002|F0002|03-Nov-2026|11:00 AM", "T001000003|F0003|04-Nov-2026|12:00 PM"})
+        main.mnu_statusped.PerformClick()
+        Responder(DialogResult.Yes)
+        Formas.frm_statusped.btn_actu.PerformClick()
+        Assert.That(Formas.frm_statusped.dg_statusped.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(1).Value)), [Is].EqualTo({"F0001"}))
+        main.type = "Vendedor"
+        Responder(DialogResult.Yes)
+        Formas.frm_statusped.btn_actu.PerformClick()
+        Assert.That(Formas.frm_statusped.dg_statusped.Rows.Count, [Is].EqualTo(3))
+        Assert.That(Vistos.Count, [Is].EqualTo(2))
+    End Sub
 End Class
