@@ -66,4 +66,30 @@ Public Class ConsultaTest
     Private Function Hoja() As String
         Return IO.File.ReadAllText(Microsoft.Office.Interop.Excel.Workbook.UltimoArchivo)
     End Function
+
+    <Test>
+    Public Sub ExportaElPedidoEnviadoConSusNotas()
+        Sql("Update pedidos Set ped_inactivo = 1 Where ped_numero = 'C001000001'")
+        main.actualizado = True
+        main.mnu_pedido.PerformClick()
+        Dim ped = Formas.frm_pedido
+        Responder("excel", DialogResult.OK)
+        Disparar(ped, "KeyDown", New KeyEventArgs(Keys.F12))
+        Assert.That(Vistos.Last(), [Is].EqualTo("Clave para activar el botón de Excel inconrrecta. Intente de nuevo"))
+        Assert.That(ped.btn_excel.Enabled, [Is].False)
+        Responder("sanitas")
+        Disparar(ped, "KeyDown", New KeyEventArgs(Keys.F12))
+        Assert.That(ped.btn_excel.Enabled)
+        ped.btn_pedido.PerformClick()
+        Dim con = Formas.frm_conpedido
+        con.dg_conpedido.Rows(0).Selected = True
+        con.GetType().GetMethod("dg_conpedido_DoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(con, {con.dg_conpedido, EventArgs.Empty})
+        ped.btn_excel.PerformClick()
+        Dim filas = Hoja().Split({vbCrLf, vbLf}, StringSplitOptions.None).Select(Function(f) f.TrimEnd(CChar(vbTab))).ToArray()
+        Assert.That(filas.Take(4), [Is].EqualTo({"Cliente:" & vbTab & "UNO", "Pedido:" & vbTab & "C001000001", "Fecha creación:" & vbTab & "01-11-2026 09:00 a. m.", "Fecha enviado:" & vbTab & "02-11-2026 10:00 a. m."}))
+        Assert.That(filas.Skip(6).Take(2), [Is].EqualTo({"P2" & vbTab & "CREMA" & vbTab & "4" & vbTab & vbTab & "10" & vbTab & "10" & vbTab & "40", "P1" & vbTab & "JABON" & vbTab & "2" & vbTab & vbTab & "10" & vbTab & "10" & vbTab & "20"}))
+        Assert.That(filas(14), [Is].EqualTo(New String(CChar(vbTab), 7) & "Total" & vbTab & "60.00"))
+        Assert.That(filas(16), Does.StartWith("El presente pedido puede presentar variaciones"))
+        Assert.That(filas(19), Does.StartWith("Este pedido esta siendo registrado con la condición de inactivo"))
+    End Sub
 End Class

@@ -158,4 +158,27 @@ Public Class FtpTest
         Assert.That(Formas.frm_statusped.dg_statusped.Rows.Count, [Is].EqualTo(3))
         Assert.That(Vistos.Count, [Is].EqualTo(2))
     End Sub
+
+    <Test>
+    Public Sub ExportaElEstadoDeCuentaYElDePedidos()
+        Arrancar_servidor()
+        IO.File.WriteAllText(IO.Path.Combine(raiz, "edocta.txt"), "F001|11/2/2026 10:00:00 AM|12/2/2026 10:00:00 AM|FAC|100.50|0|0|80.25")
+        IO.File.WriteAllText(IO.Path.Combine(raiz, "status.txt"), "C001000001|F0001|02-Nov-2026|10:00 AM")
+        main.mnu_edocta.PerformClick()
+        Responder(DialogResult.OK)
+        Formas.frm_edocta.btn_excel.PerformClick()
+        Assert.That(Vistos.Last(), [Is].EqualTo("Debe actualizar el estado de cuenta para exportar"))
+        Responder(DialogResult.Yes)
+        Formas.frm_edocta.btn_actu.PerformClick()
+        Formas.frm_edocta.btn_excel.PerformClick()
+        Assert.That(IO.File.ReadAllLines(Microsoft.Office.Interop.Excel.Workbook.UltimoArchivo), [Is].EqualTo({String.Join(vbTab, "Tipo", "Número", "Fecha", "Vencimiento", "Monto"), String.Join(vbTab, "FAC", "F001", "02-11-2026", "02-12-2026", "100.50")}))
+        main.mnu_statusped.PerformClick()
+        Responder(DialogResult.Yes)
+        Formas.frm_statusped.btn_actu.PerformClick()
+        Formas.frm_statusped.btn_excel.PerformClick()
+        Dim hoja = IO.File.ReadAllLines(Microsoft.Office.Interop.Excel.Workbook.UltimoArchivo)
+        Assert.That(hoja(0), Does.StartWith("Pedido Original" & vbTab))
+        Assert.That(hoja.Skip(1), [Is].EqualTo({String.Join(vbTab, "C001000001", "F0001", "02-Nov-2026", "10:00 AM")}))
+        Assert.That(Vistos.Count, [Is].EqualTo(3))
+    End Sub
 End Class
