@@ -119,8 +119,101 @@ Public Class frm_main
     End Sub
 
     ''' <summary>
-    ''' Inventory update. Only declared here so far: the download and load are still to come.
+    ''' Inventory update: with descarga, the inventory files (one comma-separated file per table,
+    ''' the first row naming the columns) are downloaded from the client's con_dirinv; each is then
+    ''' read through the text driver and replaces that table's rows. An earlier success in this run
+    ''' is kept unless forzar asks for a new update.
     ''' </summary>
     Friend Sub actuinvent(ByVal descarga As Boolean, ByVal forzar As Boolean)
+        If actualizado And Not forzar Then Exit Sub
+        Dim objseguridad As New Seguridad
+        Dim tablas() As String = {"productos", "lineas", "codbarras", "controlados", "imagenes"}
+        actualizado = False
+        Try
+            Using cn As New OleDbConnection(ConfigurationManager.ConnectionStrings("cs_prinelia").ToString)
+                cn.Open()
+                Dim da As New OleDbDataAdapter
+                Dim ds As New DataSet
+                da.SelectCommand = New OleDbCommand("Select con_server, con_login, con_pass, con_dirinv, con_pasivo From config Where con_id = ?", cn)
+                da.SelectCommand.Parameters.AddWithValue("@con_id", cliente)
+                da.Fill(ds)
+                Dim dr As DataRow = ds.Tables(0).Rows(0)
+                cn.Close()
+
+                If descarga Then
+                    ProgressBar1.Value = 0
+                    lbl_porc.Text = "0 %"
+                    Panel1.Visible = True
+                    If FtpConnection1.IsConnected Then FtpConnection1.Close()
+                    lbl_mensaje.Text = "Estado: CONECTANDO CON EL SERVIDOR ... " & vbCr & "Por favor espere, este proceso puede demorar unos minutos"
+                    My.Application.DoEvents()
+
+                    FtpConnection1.ServerAddress = dr("con_server").ToString
+                    FtpConnection1.ServerPort = 21
+                    FtpConnection1.UserName = dr("con_login").ToString
+                    objseguridad.texto = dr("con_pass").ToString
+                    objseguridad.desencripta()
+                    FtpConnection1.Password = objseguridad.rdesencripta
+                    FtpConnection1.SynchronizePassiveConnections = False
+                    FtpConnection1.TransferType = EnterpriseDT.Net.Ftp.FTPTransferType.BINARY
+                    If CInt(dr("con_pasivo")) = 0 Then
+                        FtpConnection1.ConnectMode = EnterpriseDT.Net.Ftp.FTPConnectMode.ACTIVE
+                    Else
+                        FtpConnection1.ConnectMode = EnterpriseDT.Net.Ftp.FTPConnectMode.PASV
+                    End If
+                    FtpConnection1.Connect()
+                    My.Application.DoEvents()
+
+                    For Each tabla As String In tablas
+                        Dim remoto As String = "../.." & dr("con_dirinv").ToString & tabla & ".txt"
+                        If Not FtpConnection1.Exists(remoto) Then Throw New System.IO.FileNotFoundException("No se encontró el archivo de inventario '" & tabla & ".txt'")
+                        ProgressBar1.Value = 0
+                        ProgressBar1.Maximum = CInt(FtpConnection1.GetSize(remoto))
+                        lbl_porc.Text = "0 %"
+                        lbl_mensaje.Text = "Estado: DESCARGANDO ARCHIVO DE INVENTARIO '" & tabla & ".txt'"
+                        My.Application.DoEvents()
+                        FtpConnection1.DownloadFile(AppDomain.CurrentDomain.BaseDirectory & tabla & ".txt", remoto)
+                    Next
+                    FtpConnection1.Close()
+                End If
+            End Using
+
+            lbl_mensaje.Text = "Estado: CARGANDO INVENTARIO"
+            My.Application.DoEvents()
+            For Each tabla As String In tablas
+                Dim ds As New DataSet
+                Using cnt As New OleDbConnection(ModuleDataAccessText.ConnectionString)
+                    cnt.Open()
+                    Dim da As New OleDbDataAdapter
+                    da.SelectCommand = New OleDbCommand("Select * From [" & tabla & ".txt]", cnt)
+                    da.Fill(ds)
+                    cnt.Close()
+                End Using
+                Using cn As New OleDbConnection(ConfigurationManager.ConnectionStrings("cs_prinelia").ToString)
+                    cn.Open()
+                    Call New OleDbCommand("Delete * From " & tabla, cn).ExecuteNonQuery()
+                    ' The columns are those the file's first row names; the values go as parameters.
+                    Dim columnas = ds.Tables(0).Columns.Cast(Of DataColumn)().Select(Function(c) c.ColumnName).ToArray()
+                    Dim insert As String = "Insert Into " & tabla & " (" & String.Join(", ", columnas) & ") Values (" & String.Join(", ", columnas.Select(Function(c) "?")) & ")"
+                    For Each fila As DataRow In ds.Tables(0).Rows
+                        Dim cmd As New OleDbCommand(insert, cn)
+                        For Each columna As String In columnas
+                            cmd.Parameters.AddWithValue("@" & columna, fila(columna))
+                        Next
+                        cmd.ExecuteNonQuery()
+                    Next
+                    cn.Close()
+                End Using
+            Next
+
+            ' frm_pedido's reminder reads the date and time back from character 57 on.
+            tsl_fecha.Text = "La última actualización del inventario se realizó el día " & Date.Now.ToString()
+            actualizado = True
+            Panel1.Visible = False
+        Catch ex As Exception
+            If FtpConnection1.IsConnected Then FtpConnection1.Close()
+            Panel1.Visible = False
+            MessageBox.Show(ex.Message, "Actualizando inventario", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        End Try
     End Sub
 End Class

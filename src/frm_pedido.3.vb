@@ -23,7 +23,8 @@ Partial Public Class frm_pedido
         ' closes before any file or database work.
         If frm_main.actualizado = False Then
             frm_main.openPedido = False
-            Me.Close()
+            ' Closed once Show has finished: Mono fails when an MDI child closes inside its Load.
+            Me.BeginInvoke(New MethodInvoker(AddressOf Me.Close))
             Exit Sub
         End If
 

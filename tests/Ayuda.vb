@@ -59,6 +59,29 @@ Friend Module Ayuda
         End Using
     End Function
 
+    ' The FTP server's root, emptied, holding the folder carpeta.
+    Public Function RaizFtp(ByVal carpeta As String) As String
+        Dim raiz = IO.Path.Combine(IO.Path.GetTempPath(), "prinelia-ftp")
+        If IO.Directory.Exists(raiz) Then IO.Directory.Delete(raiz, True)
+        IO.Directory.CreateDirectory(IO.Path.Combine(raiz, carpeta))
+        Return raiz
+    End Function
+
+    ' Debian's pyftpdlib on 127.0.0.1:21 with the user c1234 (password 4321), serving the folder raiz.
+    Public Function ServidorFtp(ByVal raiz As String) As Process
+        Dim servidor = Process.Start(New ProcessStartInfo("/usr/bin/python3", "-m pyftpdlib -i 127.0.0.1 -p 21 -w -u c1234 -P 4321 -d " & raiz) With {.UseShellExecute = False, .RedirectStandardError = True})
+        For i = 1 To 50
+            Try
+                Using s As New Net.Sockets.TcpClient("127.0.0.1", 21)
+                    Exit For
+                End Using
+            Catch ex As Net.Sockets.SocketException
+                Threading.Thread.Sleep(100)
+            End Try
+        Next
+        Return servidor
+    End Function
+
     ''' <summary>The program's start: My.MyApplication creates the main window, which is shown.</summary>
     Public Function Arrancar() As frm_main
         Dim app As New Global.PRINELIA.My.MyApplication

@@ -8,9 +8,7 @@ Public Class FtpTest
     <SetUp>
     Public Sub Preparar()
         BaseNueva()
-        raiz = IO.Path.Combine(IO.Path.GetTempPath(), "prinelia-ftp")
-        If IO.Directory.Exists(raiz) Then IO.Directory.Delete(raiz, True)
-        IO.Directory.CreateDirectory(IO.Path.Combine(raiz, "pedidos"))
+        raiz = RaizFtp("pedidos")
         IO.Directory.CreateDirectory(IO.Path.Combine(Carpeta, "Pedidos", "c1234"))
         Dim clave As New Seguridad With {.texto = "4321"}
         clave.encripta()
@@ -22,16 +20,7 @@ Public Class FtpTest
     End Sub
 
     Private Sub Arrancar_servidor()
-        servidor = Process.Start(New ProcessStartInfo("/usr/bin/python3", "-m pyftpdlib -i 127.0.0.1 -p 21 -w -u c1234 -P 4321 -d " & raiz) With {.UseShellExecute = False, .RedirectStandardError = True})
-        For i = 1 To 50
-            Try
-                Using s As New Net.Sockets.TcpClient("127.0.0.1", 21)
-                    Exit For
-                End Using
-            Catch ex As Net.Sockets.SocketException
-                Threading.Thread.Sleep(100)
-            End Try
-        Next
+        servidor = ServidorFtp(raiz)
     End Sub
 
     <TearDown>
