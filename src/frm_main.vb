@@ -26,7 +26,7 @@ Public Class frm_main
     ''' </summary>
     Private Sub cargar_clientes() Handles cmb_cliente.DropDown
         Try
-            Using cn As New OleDbConnection(ConfigurationManager.ConnectionStrings("cs_prinelia").ToString)
+            Using cn As New OleDbConnection(ConfigurationManager.ConnectionStrings("cs_prinelia").ToString), cnt As New OleDbConnection(ModuleDataAccessText.ConnectionString)
                 cn.Open()
                 Dim da As New OleDbDataAdapter
                 Dim ds As New DataSet
@@ -130,7 +130,7 @@ Public Class frm_main
         Dim tablas() As String = {"productos", "lineas", "codbarras", "controlados", "imagenes"}
         actualizado = False
         Try
-            Using cn As New OleDbConnection(ConfigurationManager.ConnectionStrings("cs_prinelia").ToString)
+            Using cn As New OleDbConnection(ConfigurationManager.ConnectionStrings("cs_prinelia").ToString), cnt As New OleDbConnection(ModuleDataAccessText.ConnectionString)
                 cn.Open()
                 Dim da As New OleDbDataAdapter
                 Dim ds As New DataSet
@@ -138,7 +138,6 @@ Public Class frm_main
                 da.SelectCommand.Parameters.AddWithValue("@con_id", cliente)
                 da.Fill(ds)
                 Dim dr As DataRow = ds.Tables(0).Rows(0)
-                cn.Close()
 
                 If descarga Then
                     ProgressBar1.Value = 0
@@ -176,21 +175,14 @@ Public Class frm_main
                     Next
                     FtpConnection1.Close()
                 End If
-            End Using
 
-            lbl_mensaje.Text = "Estado: CARGANDO INVENTARIO"
-            My.Application.DoEvents()
-            For Each tabla As String In tablas
-                Dim ds As New DataSet
-                Using cnt As New OleDbConnection(ModuleDataAccessText.ConnectionString)
-                    cnt.Open()
-                    Dim da As New OleDbDataAdapter
+                lbl_mensaje.Text = "Estado: CARGANDO INVENTARIO"
+                My.Application.DoEvents()
+                cnt.Open()
+                For Each tabla As String In tablas
+                    ds = New DataSet
                     da.SelectCommand = New OleDbCommand("Select * From [" & tabla & ".txt]", cnt)
                     da.Fill(ds)
-                    cnt.Close()
-                End Using
-                Using cn As New OleDbConnection(ConfigurationManager.ConnectionStrings("cs_prinelia").ToString)
-                    cn.Open()
                     Call New OleDbCommand("Delete * From " & tabla, cn).ExecuteNonQuery()
                     ' The columns are those the file's first row names; the values go as parameters.
                     Dim columnas = ds.Tables(0).Columns.Cast(Of DataColumn)().Select(Function(c) c.ColumnName).ToArray()
@@ -202,9 +194,10 @@ Public Class frm_main
                         Next
                         cmd.ExecuteNonQuery()
                     Next
-                    cn.Close()
-                End Using
-            Next
+                Next
+                cnt.Close()
+                cn.Close()
+            End Using
 
             ' frm_pedido's reminder reads the date and time back from character 57 on.
             tsl_fecha.Text = "La última actualización del inventario se realizó el día " & Date.Now.ToString()
