@@ -142,8 +142,9 @@ Public Class frm_conpedido
                 ' Totals are recomputed only after the grid is bound and its lock state set.
                 frm_pedido.totales()
                 frm_pedido.txt_producto.Focus()
-                ' Closing raises FormClosing, which clears openConPedido in the editor.
-                Me.Close()
+                ' Closing raises FormClosing, which clears openConPedido in the editor. It runs once
+                ' the double-click has ended: Mono's grid fails when its form closes inside it.
+                Me.BeginInvoke(New MethodInvoker(AddressOf Me.Close))
             End Using
         Catch ex As Exception
             MessageBox.Show(ex.Message, Me.Name & "(dg_conpedido_DoubleClick)", MessageBoxButtons.OK, MessageBoxIcon.Error)

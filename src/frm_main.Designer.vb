@@ -41,7 +41,7 @@ Partial Class frm_main
         Me.lbl_porc = New System.Windows.Forms.Label()
         Me.ProgressBar1 = New System.Windows.Forms.ProgressBar()
         Me.lbl_mensaje = New System.Windows.Forms.Label()
-        Me.lbl_inactivo = New System.Windows.Forms.Label()
+        Me.lbl_inactivo = New System.Windows.Forms.ToolStripStatusLabel()
         Me.Timer2 = New System.Windows.Forms.Timer(Me.components)
         Me.FtpConnection1 = New EnterpriseDT.Net.Ftp.FTPConnection(Me.components)
         Me.MenuStrip1.SuspendLayout()
@@ -122,7 +122,7 @@ Partial Class frm_main
         '
         'StatusStrip1
         '
-        Me.StatusStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.tsl_registro, Me.tsl_login, Me.tsl_fecha})
+        Me.StatusStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.tsl_registro, Me.lbl_inactivo, Me.tsl_login, Me.tsl_fecha})
         Me.StatusStrip1.Location = New System.Drawing.Point(0, 707)
         Me.StatusStrip1.Name = "StatusStrip1"
         Me.StatusStrip1.Size = New System.Drawing.Size(1008, 22)
@@ -178,11 +178,8 @@ Partial Class frm_main
         '
         'lbl_inactivo
         '
-        Me.lbl_inactivo.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.lbl_inactivo.AutoSize = True
         Me.lbl_inactivo.Font = New System.Drawing.Font("Arial", 12.0!, System.Drawing.FontStyle.Bold)
         Me.lbl_inactivo.ForeColor = System.Drawing.Color.Red
-        Me.lbl_inactivo.Location = New System.Drawing.Point(760, 680)
         Me.lbl_inactivo.Name = "lbl_inactivo"
         '
         'Timer2
@@ -199,7 +196,6 @@ Partial Class frm_main
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(1008, 729)
-        Me.Controls.Add(Me.lbl_inactivo)
         Me.Controls.Add(Me.Panel1)
         Me.Controls.Add(Me.StatusStrip1)
         Me.Controls.Add(Me.MenuStrip1)
@@ -240,7 +236,7 @@ Partial Class frm_main
     Friend WithEvents lbl_porc As System.Windows.Forms.Label
     Friend WithEvents ProgressBar1 As System.Windows.Forms.ProgressBar
     Friend WithEvents lbl_mensaje As System.Windows.Forms.Label
-    Friend WithEvents lbl_inactivo As System.Windows.Forms.Label
+    Friend WithEvents lbl_inactivo As System.Windows.Forms.ToolStripStatusLabel
     Friend WithEvents Timer2 As System.Windows.Forms.Timer
     Friend WithEvents FtpConnection1 As EnterpriseDT.Net.Ftp.FTPConnection
 End Class

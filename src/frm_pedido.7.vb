@@ -195,6 +195,13 @@ Partial Public Class frm_pedido
         End Try
     End Sub
 
+    Private Sub dg_productos_CellBeginEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellCancelEventArgs) Handles dg_productos.CellBeginEdit
+        ' Mono's grid starts editing its current cell whenever it is bound, and takes the focus.
+        ' As on .NET, a cell is edited only while the grid has the focus, so that no edit outlives
+        ' the order it was typed in or ends while the grid is being bound again.
+        e.Cancel = Not dg_productos.ContainsFocus
+    End Sub
+
     Private Sub dg_productos_CellFormatting(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellFormattingEventArgs) Handles dg_productos.CellFormatting
         ' Rows with a quantity other than empty or "0" are drawn bold in blue. This runs once per
         ' cell, so the whole row is styled.

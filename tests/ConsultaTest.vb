@@ -33,8 +33,9 @@ Public Class ConsultaTest
         con.btn_del.PerformClick()
         Assert.That(Valor("Select Count(*) From pedidos Where ped_numero = 'C001000003'"), [Is].EqualTo(0))
         con.dg_conpedido.Rows(0).Selected = True
-        ' The handler itself: it closes the lookup, which Mono's grid does not survive inside its own event.
-        con.GetType().GetMethod("dg_conpedido_DoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(con, {con.dg_conpedido, EventArgs.Empty})
+        Disparar(con.dg_conpedido, "DoubleClick", EventArgs.Empty)
+        Application.DoEvents()
+        Assert.That(con.IsDisposed And Not main.IsDisposed)
         With Formas.frm_pedido
             Assert.That(.txt_pedido.Text, [Is].EqualTo("C001000001"))
             Assert.That(.dg_productos.Rows.Count, [Is].EqualTo(2))
@@ -83,7 +84,7 @@ Public Class ConsultaTest
         ped.btn_pedido.PerformClick()
         Dim con = Formas.frm_conpedido
         con.dg_conpedido.Rows(0).Selected = True
-        con.GetType().GetMethod("dg_conpedido_DoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(con, {con.dg_conpedido, EventArgs.Empty})
+        Disparar(con.dg_conpedido, "DoubleClick", EventArgs.Empty)
         ped.btn_excel.PerformClick()
         Dim filas = Hoja().Split({vbCrLf, vbLf}, StringSplitOptions.None).Select(Function(f) f.TrimEnd(CChar(vbTab))).ToArray()
         Assert.That(filas.Take(4), [Is].EqualTo({"Cliente:" & vbTab & "UNO", "Pedido:" & vbTab & "C001000001", "Fecha creación:" & vbTab & "01-11-2026 09:00 a. m.", "Fecha enviado:" & vbTab & "02-11-2026 10:00 a. m."}))

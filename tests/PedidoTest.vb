@@ -51,11 +51,16 @@ Public Class PedidoTest
         Assert.That(Productos(), [Is].EqualTo({"P3"}))
         ped.cmb_lineas.SelectedItem = "<Últimos ingresos (5 días)>"
         Assert.That(Productos(), [Is].EqualTo({"P1"}))
-        ped.cargar("<Todos>", "rosa")
+        ped.cmb_lineas.SelectedItem = "<Todos>"
+        ' Typed in the search box, which keeps the focus while the list reloads.
+        ped.txt_producto.Focus()
+        ped.txt_producto.Text = "rosa"
+        Disparar(ped.txt_producto, "KeyUp", New KeyEventArgs(Keys.A))
         Assert.That(Productos(), [Is].EqualTo({"P2"}))
+        Assert.That(ped.txt_producto.Focused)
+        ped.txt_producto.Text = ""
         ped.cargar("<Todos>", "EP3")
         Assert.That(Productos(), [Is].EqualTo({"P3"}))
-        ped.cmb_lineas.SelectedItem = "<Todos>"
         ped.cmb_tipo.SelectedItem = "Cremas"
         Assert.That(Productos(), [Is].EqualTo({"P3", "P2"}))
         ped.rdb_misc.Checked = True
@@ -123,6 +128,30 @@ Public Class PedidoTest
         ped.btn_clean.PerformClick()
         Assert.That(ped.txt_pedido.Text, [Is].EqualTo("C001000001"))
         Assert.That(Valor("Select con_corre From config"), [Is].EqualTo("000002"))
+        Assert.That(Vistos, [Is].Empty)
+    End Sub
+
+    ' Types a quantity in the product's cell and leaves the edit pending, then clicks the button,
+    ' which takes the focus from the grid as the user's click does.
+    Private Sub TeclearYPulsar(ByVal producto As String, ByVal cantidad As String, ByVal boton As Button)
+        ped.dg_productos.Focus()
+        ped.dg_productos.CurrentCell = ped.dg_productos.Rows(Array.IndexOf(Productos(), producto)).Cells(0)
+        ped.dg_productos.EditingControl.Text = cantidad
+        boton.Focus()
+        boton.PerformClick()
+    End Sub
+
+    <Test>
+    Public Sub LaCantidadPendienteQuedaEnSuPedidoAlLimpiarOConsultar()
+        TeclearYPulsar("P1", "4", ped.btn_clean)
+        Assert.That(ped.txt_pedido.Text, [Is].EqualTo("C001000002"))
+        TeclearYPulsar("P2", "6", ped.btn_pedido)
+        Formas.frm_conpedido.dg_conpedido.Rows(0).Selected = True
+        Disparar(Formas.frm_conpedido.dg_conpedido, "DoubleClick", EventArgs.Empty)
+        Application.DoEvents()
+        Assert.That(ped.txt_pedido.Text, [Is].EqualTo("C001000001"))
+        Assert.That(Valor("Select group_concat(ped_numero || ':' || ped_prod || ':' || ped_cant) From pedidos"), [Is].EqualTo("C001000001:P1:4,C001000002:P2:6"))
+        Assert.That(Valor("Select group_concat(pro_cant) From (Select pro_cant From productos Order By pro_id)"), [Is].EqualTo("46,94,8,0"))
         Assert.That(Vistos, [Is].Empty)
     End Sub
 
