@@ -197,9 +197,15 @@ Partial Public Class frm_pedido
 
     Private Sub dg_productos_CellBeginEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellCancelEventArgs) Handles dg_productos.CellBeginEdit
         ' Mono's grid starts editing its current cell whenever it is bound, and takes the focus.
-        ' As on .NET, a cell is edited only while the grid has the focus, so that no edit outlives
-        ' the order it was typed in or ends while the grid is being bound again.
-        e.Cancel = Not dg_productos.ContainsFocus
+        ' As on .NET, a cell is edited only while the grid is the focused control, so that no edit
+        ' outlives the order it was typed in or ends while the grid is being bound again.
+        e.Cancel = Not (dg_productos.ContainsFocus Or ActiveControl Is dg_productos)
+    End Sub
+
+    Private Sub dg_productos_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles dg_productos.Leave
+        ' The grid has ended its edit on leaving; Mono cannot end one left empty, since it reads ""
+        ' as no number, so that edit, in which nothing was entered, is dropped.
+        dg_productos.CancelEdit()
     End Sub
 
     Private Sub dg_productos_CellFormatting(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellFormattingEventArgs) Handles dg_productos.CellFormatting

@@ -52,7 +52,10 @@ Public Class PedidoTest
         ped.cmb_lineas.SelectedItem = "<Últimos ingresos (5 días)>"
         Assert.That(Productos(), [Is].EqualTo({"P1"}))
         ped.cmb_lineas.SelectedItem = "<Todos>"
-        ' Typed in the search box, which keeps the focus while the list reloads.
+        ' Typed in the search box after a quantity cell was entered and left empty; the box keeps
+        ' the focus while the list reloads.
+        ped.dg_productos.Focus()
+        ped.dg_productos.BeginEdit(True)
         ped.txt_producto.Focus()
         ped.txt_producto.Text = "rosa"
         Disparar(ped.txt_producto, "KeyUp", New KeyEventArgs(Keys.A))
