@@ -243,7 +243,7 @@ Public Class frm_parametros
                     ' requires every other column to be aggregated.
                     SQLStat = "Select Min(con_nombre) As con_nombre, ped_prod, Min(ped_descrip) As ped_descrip" & _
                                 ", Sum(ped_cant) As ped_cant, Min(ped_precio) As ped_precio" & _
-                                ", Min(ped_total - ped_pp + ped_iva) As ped_total" & _
+                                ", Sum(ped_total - ped_pp + ped_iva) As ped_total" & _
                                 " From pedidos Inner Join config On ped_cli = con_id Where ped_cli = ?" & _
                                 " And ped_enviado = 1 And ped_fenv Between ? And ?" & _
                                 " Group By ped_prod"

@@ -167,14 +167,16 @@ Partial Public Class frm_pedido
         Else
             ok_multiplo = True
         End If
-        ' With no multiple, only package rounding applies. Here only the cell changes; ped keeps
-        ' its value for the final check.
+        ' With no multiple, only package rounding applies; the rounded quantity meets the final
+        ' stock check.
         If mul = 0 And CInt(0 & bulto) > 0 Then
             If ped Mod CInt(0 & bulto) <> 0 And ped > CInt(0 & bulto) And Not ok_control Then
                 If MessageBox.Show("El bulto original de este producto contiene " & bulto & " unidades." & vbCr & "¿Desea aumentar las unidades al siguiente bulto completo?", "Carga de pedidos", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes Then
                     dg_productos.Rows(fila).Cells(0).Value = (Int(ped / CDbl(bulto)) + 1) * CDbl(bulto)
+                    ped = CInt((Int(ped / CDbl(bulto)) + 1) * CDbl(bulto))
                 Else
                     dg_productos.Rows(fila).Cells(0).Value = Int(ped / CDbl(bulto)) * CDbl(bulto)
+                    ped = CInt(Int(ped / CDbl(bulto)) * CDbl(bulto))
                 End If
                 ok_control = True
             Else

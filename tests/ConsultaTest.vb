@@ -60,7 +60,8 @@ Public Class ConsultaTest
         End With
         main.mnu_vtaxpro.PerformClick()
         Formas.frm_parametros.btn_run.PerformClick()
-        Assert.That(Hoja(), Does.Contain("P1" & vbTab & "X" & vbTab & "3"))
+        ' A product's amount is the sum of its lines in the sent orders: 20 and 10.
+        Assert.That(Hoja(), Does.Contain("P1" & vbTab & "X" & vbTab & "3" & vbTab & "1" & vbTab & "30" & vbLf))
         Assert.That(Vistos, [Is].Empty)
     End Sub
 

@@ -111,10 +111,11 @@ Public Class PedidoTest
         Pedir("P3", 4)
         Assert.That(Vistos, [Is].EqualTo({"Sólo disponible 3 unidades"}))
         Assert.That(Valor("Select ped_cant From pedidos Where ped_prod = 'P3' And ped_enviado = 0"), [Is].EqualTo(2))
+        ' Rounded up to the next full package of 12, 50 would order 60 of the 50 in stock.
         Vistos.Clear()
-        Responder(DialogResult.No, DialogResult.OK)
-        Pedir("P1", 60)
-        Assert.That(Vistos, [Is].EqualTo({"Cantidad excedida"}))
+        Responder(DialogResult.Yes, DialogResult.OK)
+        Pedir("P1", 50)
+        Assert.That(Vistos.Skip(1), [Is].EqualTo({"Cantidad excedida"}))
         Assert.That(Valor("Select Count(*) From pedidos Where ped_prod = 'P1'"), [Is].EqualTo(0))
     End Sub
 
