@@ -203,8 +203,8 @@ Partial Public Class frm_pedido
     End Sub
 
     Private Sub dg_productos_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles dg_productos.Leave
-        ' The grid has ended its edit on leaving; Mono cannot end one left empty, since it reads ""
-        ' as no number, so that edit, in which nothing was entered, is dropped.
+        ' The grid has ended its edit on leaving, except one left empty, which Mono cannot end (it
+        ' reads "" as no number); that edit is dropped and the cell keeps its quantity.
         dg_productos.CancelEdit()
     End Sub
 
