@@ -128,6 +128,10 @@ Public Class frm_conpedido
                 ' compares equal to "0". Any other value locks the grid, send button and checkbox,
                 ' and enables only the Excel export.
                 If command.ExecuteScalar = "0" Then
+                    ' An editable order is shown in the order screen's own list, whose quantity
+                    ' edits read the columns this select lacks; ticking the box above reloads it
+                    ' only when it was not ticked yet.
+                    frm_pedido.cargar(frm_pedido.cmb_lineas.Text, "")
                     frm_pedido.btn_send.Enabled = True
                     frm_pedido.chb_pedido.Enabled = True
                     frm_pedido.dg_productos.Enabled = True

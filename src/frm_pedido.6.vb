@@ -349,9 +349,9 @@ verificar:
     End Sub
 
     Private Sub dg_productos_CellClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dg_productos.CellClick
-        ' The header (-1) and the first row (0) are both excluded; other clicks jump to the
-        ' quantity cell and start editing it.
-        If e.RowIndex > 0 Then
+        ' The header (-1) is excluded; a click on any product row jumps to its quantity cell
+        ' and starts editing it.
+        If e.RowIndex >= 0 Then
             dg_productos.CurrentCell = dg_productos.Rows.Item(e.RowIndex).Cells(0)
             dg_productos.BeginEdit(True)
         End If

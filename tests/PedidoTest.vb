@@ -160,6 +160,37 @@ Public Class PedidoTest
     End Sub
 
     <Test>
+    Public Sub ElPedidoSinEnviarDeLaConsultaSeEditaConLaCasillaMarcada()
+        Pedir("P2", 6)
+        ped.btn_clean.PerformClick()
+        ' Ticked before the lookup loads the unsent order, so ticking it there changes nothing.
+        ped.chb_pedido.Checked = True
+        ped.btn_pedido.PerformClick()
+        Formas.frm_conpedido.dg_conpedido.Rows(0).Selected = True
+        Disparar(Formas.frm_conpedido.dg_conpedido, "DoubleClick", EventArgs.Empty)
+        Application.DoEvents()
+        Pedir("P2", 12)
+        Assert.That(Valor("Select ped_numero || ':' || ped_cant From pedidos"), [Is].EqualTo("C001000001:12"))
+        Assert.That(Valor("Select pro_cant From productos Where pro_id = 'P2'"), [Is].EqualTo(88))
+        Assert.That(Vistos, [Is].Empty)
+    End Sub
+
+    <Test>
+    Public Sub ElClicEnLaPrimeraFilaLlevaLaEdicionAElla()
+        ' While the third row's quantity is edited, a click on the first row's description.
+        Pedir("P1", 3)
+        ped.dg_productos.Focus()
+        ped.dg_productos.CurrentCell = ped.dg_productos.Rows(2).Cells(0)
+        Dim r = ped.dg_productos.GetCellDisplayRectangle(2, 0, False)
+        Dim m As New MouseEventArgs(MouseButtons.Left, 1, r.X + 5, r.Y + 5, 0)
+        Disparar(ped.dg_productos, "MouseDown", m)
+        Disparar(ped.dg_productos, "MouseUp", m)
+        ped.dg_productos.EditingControl.Text = "2"
+        ped.dg_productos.EndEdit()
+        Assert.That(Valor("Select group_concat(ped_prod || ':' || ped_cant) From pedidos"), [Is].EqualTo("P1:3,P3:2"))
+    End Sub
+
+    <Test>
     Public Sub CargaArchivoConRechazosYGeneraFallas()
         Sql("Insert Into codbarras Values ('P3', 'B3')")
         Dim archivo = IO.Path.Combine(Carpeta, "carga.txt")
