@@ -26,7 +26,7 @@ Public Class frm_main
     ''' </summary>
     Private Sub cargar_clientes() Handles cmb_cliente.DropDown
         Try
-            Using cn As New OleDbConnection(ConfigurationManager.ConnectionStrings("cs_prinelia").ToString), cnt As New OleDbConnection(ModuleDataAccessText.ConnectionString)
+            Using cn As New OleDbConnection(ConfigurationManager.ConnectionStrings("cs_prinelia").ToString)
                 cn.Open()
                 Dim da As New OleDbDataAdapter
                 Dim ds As New DataSet
