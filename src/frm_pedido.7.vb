@@ -208,6 +208,15 @@ Partial Public Class frm_pedido
         dg_productos.CancelEdit()
     End Sub
 
+    Private Sub dg_productos_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles dg_productos.MouseDown
+        ' An edit left empty, which Mono cannot end, is dropped before the click moves the edit to
+        ' the clicked cell, the grid keeping the focus; a typed quantity is still ended on its own row.
+        If dg_productos.IsCurrentCellInEditMode AndAlso dg_productos.EditingControl.Text = "" Then
+            dg_productos.Focus()
+            dg_productos.CancelEdit()
+        End If
+    End Sub
+
     Private Sub dg_productos_CellFormatting(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellFormattingEventArgs) Handles dg_productos.CellFormatting
         ' Rows with a quantity other than empty or "0" are drawn bold in blue. This runs once per
         ' cell, so the whole row is styled.

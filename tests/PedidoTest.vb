@@ -191,6 +191,24 @@ Public Class PedidoTest
     End Sub
 
     <Test>
+    Public Sub ElClicTrasEnterLlevaLaEdicionVaciaALaFilaPulsada()
+        ' P3 gets 2 and Enter, which opens the empty edit of P2's quantity; then a click on P1.
+        Responder()
+        ped.dg_productos.Focus()
+        ped.dg_productos.BeginEdit(True)
+        ped.dg_productos.EditingControl.Text = "2"
+        Disparar(ped.dg_productos, "KeyDown", New KeyEventArgs(Keys.Enter))
+        Dim r = ped.dg_productos.GetCellDisplayRectangle(0, 2, False)
+        Dim m As New MouseEventArgs(MouseButtons.Left, 1, r.X + 5, r.Y + 5, 0)
+        Disparar(ped.dg_productos, "MouseDown", m)
+        Disparar(ped.dg_productos, "MouseUp", m)
+        ped.dg_productos.EditingControl.Text = "3"
+        ped.dg_productos.EndEdit()
+        Assert.That(Valor("Select group_concat(ped_prod || ':' || ped_cant) From (Select * From pedidos Order By ped_prod)"), [Is].EqualTo("P1:3,P3:2"))
+        Assert.That(Vistos, [Is].Empty)
+    End Sub
+
+    <Test>
     Public Sub CargaArchivoConRechazosYGeneraFallas()
         Sql("Insert Into codbarras Values ('P3', 'B3')")
         Dim archivo = IO.Path.Combine(Carpeta, "carga.txt")
