@@ -160,7 +160,9 @@ Public Class frm_acceso
                 sql = "Update acceso Set acc_server = ?, acc_dirinv = ?," & _
                             " acc_dirped = ?, acc_dirfac = ?," & _
                             " acc_dirfal = ?, acc_pasivo = " & optPasivo & ""
-                dscon = New OleDbCommand(sql, conpfld)
+                ' One transaction: if the config update fails, acceso keeps its old values too.
+                Dim tr As OleDbTransaction = conpfld.BeginTransaction()
+                dscon = New OleDbCommand(sql, conpfld, tr)
                 ' OleDb binds "?" by position, so these AddWithValue calls must stay in the order
                 ' the placeholders appear in the SQL.
                 dscon.Parameters.AddWithValue("?", Me.txt_server.Text)
@@ -175,15 +177,14 @@ Public Class frm_acceso
                             " con_dirped = ?, con_dirfac = ? + con_login + ?," & _
                             " con_dirfal = ? + con_login + ?," & _
                             " con_pasivo = " & optPasivo & ""
-                dscon = New OleDbCommand(sql, conpfld)
+                dscon = New OleDbCommand(sql, conpfld, tr)
                 dscon.Parameters.AddWithValue("?", Me.txt_server.Text)
                 dscon.Parameters.AddWithValue("?", Me.txt_dirinv.Text)
                 dscon.Parameters.AddWithValue("?", Me.txt_dirped.Text)
                 ' Fills con_dirfac with the part of txt_dirfac before "c0000", then each row's
                 ' con_login, then the part after it. For "fac/c0000/x" that gives "fac/" +
                 ' con_login + "/x". Without "c0000" InStr returns 0, Mid gets length -1 and
-                ' throws. By then the acceso update has already run, so acceso holds the new
-                ' values and config keeps the old ones.
+                ' throws, and the transaction is not committed, so neither table changes.
                 dscon.Parameters.AddWithValue("?", Mid(Me.txt_dirfac.Text, 1, InStr(Me.txt_dirfac.Text, "c0000") - 1))
                 dscon.Parameters.AddWithValue("?", Mid(Me.txt_dirfac.Text, InStr(Me.txt_dirfac.Text, "c0000") + 5, Len(Me.txt_dirfac.Text)))
                 ' Same split around "c0000" for txt_dirfal into con_dirfal, with the same failure
@@ -191,6 +192,7 @@ Public Class frm_acceso
                 dscon.Parameters.AddWithValue("?", Mid(Me.txt_dirfal.Text, 1, InStr(Me.txt_dirfal.Text, "c0000") - 1))
                 dscon.Parameters.AddWithValue("?", Mid(Me.txt_dirfal.Text, InStr(Me.txt_dirfal.Text, "c0000") + 5, Len(Me.txt_dirfal.Text)))
                 dscon.ExecuteNonQuery()
+                tr.Commit()
                 MessageBox.Show("Acceso modificado. Reinicie la aplicación para recargar los datos", "Configuración de acceso", MessageBoxButtons.OK, MessageBoxIcon.Information)
                 conpfld.Close()
             End Using

@@ -337,6 +337,12 @@ Public Class frm_config
                         Exit Sub
                     End If
 
+                    ' The folders removed below are those of the stored login, not of one typed since.
+                    strsql = "Select con_login From config Where con_id = ?"
+                    objcmd = New OleDb.OleDbCommand(strsql, conn)
+                    objcmd.Parameters.AddWithValue("@con_id", CLng(txt_codigo.Text))
+                    txt_login.Text = objcmd.ExecuteScalar
+
                     'Realizamos el borrado
                     strsql = "Delete * From config Where con_id = ?"
                     objcmd = New OleDb.OleDbCommand(strsql, conn)
@@ -567,8 +573,8 @@ Public Class frm_config
 
     Private Sub txt_nroinstal_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txt_nroinstal.KeyDown
         If e.KeyValue = Keys.Enter Then
-            ' Pads to three digits: "7" becomes "007". An empty box makes Convert.ToInt32 raise.
-            txt_nroinstal.Text = String.Format("{0:000}", Convert.ToInt32(txt_nroinstal.Text))
+            ' Pads to three digits: "7" becomes "007". An empty box stays empty.
+            If txt_nroinstal.Text <> "" Then txt_nroinstal.Text = String.Format("{0:000}", Convert.ToInt32(txt_nroinstal.Text))
             txt_corre.Focus()
         End If
     End Sub
@@ -583,7 +589,7 @@ Public Class frm_config
     End Sub
 
     Private Sub txt_nroinstal_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles txt_nroinstal.Leave
-        txt_nroinstal.Text = String.Format("{0:000}", Convert.ToInt32(txt_nroinstal.Text))
+        If txt_nroinstal.Text <> "" Then txt_nroinstal.Text = String.Format("{0:000}", Convert.ToInt32(txt_nroinstal.Text))
     End Sub
 
 End Class

@@ -253,10 +253,11 @@ Public Class frm_conpedido
                     Dim Str As String
                     Using cnx As New OleDbConnection(ConfigurationManager.ConnectionStrings("cs_prinelia").ToString)
                         cnx.Open()
-                        ' Every row with this order number is removed, then the grid is rebuilt
-                        ' from the database.
-                        Str = "Delete * From pedidos Where ped_numero = ?"
+                        ' Every row of this client with this order number is removed, then the
+                        ' grid is rebuilt from the database.
+                        Str = "Delete * From pedidos Where ped_cli = ? And ped_numero = ?"
                         cmd = New OleDbCommand(Str, cnx)
+                        cmd.Parameters.AddWithValue("?", frm_main.cliente)
                         cmd.Parameters.AddWithValue("?", Me.dg_conpedido.SelectedRows(0).Cells(0).Value.ToString)
                         cmd.ExecuteNonQuery()
                         cargar()

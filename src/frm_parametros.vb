@@ -134,10 +134,9 @@ Public Class frm_parametros
                     ' Truncated to the date so the whole first day counts, whatever time the
                     ' picker holds.
                     MyCmd.Parameters.AddWithValue("?", dtdesde.Date)
-                    ' The upper bound is the day after "Hasta" at midnight, so orders shipped at
-                    ' any time on the last day are included; with Between, a "Hasta" of day D
-                    ' gives the range start-of-"Desde" to D+1 at 00:00.
-                    MyCmd.Parameters.AddWithValue("?", Convert.ToDateTime(dthasta).AddDays(1).Date)
+                    ' The upper bound is the last second of "Hasta", so orders shipped at any
+                    ' time on the last day are included and none of the next day's.
+                    MyCmd.Parameters.AddWithValue("?", Convert.ToDateTime(dthasta).AddDays(1).Date.AddSeconds(-1))
                     Dim MyDataA As New OleDb.OleDbDataAdapter
                     Dim MyDataS As New DataSet
 
@@ -253,7 +252,7 @@ Public Class frm_parametros
                     ' Same positional order as the query: customer, from, to.
                     MyCmd.Parameters.AddWithValue("?", frm_main.cliente)
                     MyCmd.Parameters.AddWithValue("?", dtdesde.Date)
-                    MyCmd.Parameters.AddWithValue("?", Convert.ToDateTime(dthasta).AddDays(1).Date)
+                    MyCmd.Parameters.AddWithValue("?", Convert.ToDateTime(dthasta).AddDays(1).Date.AddSeconds(-1))
                     Dim MyDataA As New OleDb.OleDbDataAdapter
                     Dim MyDataS As New DataSet
 

@@ -47,13 +47,13 @@ Partial Public Class frm_pedido
                     If IsDBNull(cmd.ExecuteScalar) Or cmd.ExecuteScalar = 0 Then
                         num_anterior = txt_pedido.Text
                         If frm_main.type = "Vendedor" Then
-                            str_select = "Select Top 1 Iif(ped_prod, '') From pedidos Where ped_cli = ? And ped_numero = ?"
+                            str_select = "Select Top 1 Iif(IsNull(ped_prod), '', ped_prod) From pedidos Where ped_cli = ? And ped_numero = ?"
                             num_anterior = "V" & con_insta & String.Format("{0:000000}", Convert.ToInt32(con_corre - 1))
                         ElseIf frm_main.type = "Oficina" Then
-                            str_select = "Select Top 1 Iif(ped_prod, '') From pedidos Where ped_cli = ? And ped_numero = ?"
+                            str_select = "Select Top 1 Iif(IsNull(ped_prod), '', ped_prod) From pedidos Where ped_cli = ? And ped_numero = ?"
                             num_anterior = "O" & con_insta & String.Format("{0:000000}", Convert.ToInt32(con_corre - 1))
                         ElseIf frm_main.type = "Cliente" Then
-                            str_select = "Select Top 1 Iif(ped_prod, '') From pedidos Where ped_cli = ? And ped_numero = ?"
+                            str_select = "Select Top 1 Iif(IsNull(ped_prod), '', ped_prod) From pedidos Where ped_cli = ? And ped_numero = ?"
                             num_anterior = "C" & con_insta & String.Format("{0:000000}", Convert.ToInt32(con_corre - 1))
                         End If
                         cmd = New OleDbCommand(str_select, con)
@@ -69,7 +69,7 @@ Partial Public Class frm_pedido
                             str_select = "Select Mid(Max(ped_numero), 5, 6) As ped_numero From pedidos Where ped_cli = ?"
                             cmd = New OleDbCommand(str_select, con)
                             cmd.Parameters.AddWithValue("?", frm_main.cliente)
-                            str_corre = String.Format("{0:000000}", Convert.ToInt32(Mid(cmd.ExecuteScalar, 5)))
+                            str_corre = String.Format("{0:000000}", Convert.ToInt32(cmd.ExecuteScalar))
                             str_select = "Update config Set con_corre = ? Where con_id = ?"
                             cmd = New OleDbCommand(str_select, con)
                             cmd.Parameters.AddWithValue("?", str_corre)
@@ -154,6 +154,8 @@ Partial Public Class frm_pedido
                 Dim path2 As String
 
                 celda = dg_productos.CurrentCell
+                ' With no product listed there is no picture to show.
+                If celda Is Nothing Then Exit Sub
                 str_select = "Select imag_url From imagenes Where imag_codprod = ?"
                 cmd = New OleDbCommand(str_select, con)
                 cmd.Parameters.AddWithValue("?", dg_productos.Rows(celda.RowIndex).Cells(1).Value.ToString)

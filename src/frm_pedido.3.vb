@@ -8,8 +8,8 @@ Partial Public Class frm_pedido
     Inherits System.Windows.Forms.Form
 
     Private Sub frm_pedido_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        ' The form stays hidden until loading finishes. Because the Catch does not exit, it
-        ' becomes visible, and id and cargar still run, even after an error.
+        ' The form stays hidden until loading finishes. After an error it is closed instead, and
+        ' id and cargar do not run.
         Me.Visible = False
         Me.MdiParent = frm_main
 
@@ -115,8 +115,7 @@ Partial Public Class frm_pedido
                         objseguridad.desencripta()
                         con_pass = objseguridad.rdesencripta
                         con_dirped = dr("con_dirped").ToString
-                        ' A null con_dpp makes CInt throw. That skips the account check and the
-                        ' filter lists, although the form is still shown.
+                        ' A null con_dpp makes CInt throw, and the Catch closes the form.
                         con_dpp = CInt(dr("con_dpp"))
                         con_insta = dr("con_insta").ToString
                         con_pasivo = dr("con_pasivo").ToString
@@ -143,9 +142,8 @@ Partial Public Class frm_pedido
 
                         If Not IsNothing(linea) Then
                             ' Option Compare Text makes this Select Case ignore case, so "cd|"
-                            ' matches "CD|". A line shorter than three characters makes Substring
-                            ' throw and jumps to the outer Catch.
-                            Select Case linea.Substring(0, 3)
+                            ' matches "CD|". A line shorter than three characters matches none.
+                            Select Case Mid(linea, 1, 3)
                                 Case "CD|"
                                     linea = linea.Substring(3)
                                     ' InStr is 1-based and Substring is 0-based, so i - 1 is the
@@ -288,6 +286,10 @@ Partial Public Class frm_pedido
             End Using
         Catch ex As Exception
             MessageBox.Show(ex.Message, "frm_pedido_Load", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            ' Without its configuration the order screen is closed as when the inventory fails.
+            frm_main.openPedido = False
+            Me.BeginInvoke(New MethodInvoker(AddressOf Me.Close))
+            Exit Sub
         End Try
 
         Me.Visible = True

@@ -565,8 +565,8 @@ Partial Public Class frm_pedido
                                          & " productos.pro_umanejo, productos.pro_precio, productos.pro_precio As pro_costo, productos.pro_ean, pedidos.ped_cant * productos.pro_precio As total," _
                                          & " productos.pro_volumen, productos.pro_iva, Iif (productos.pro_regulado = 0, 'N', 'S') As pro_regulado," _
                                          & " productos.pro_minvtaxped, productos.pro_maxvtamen, productos.pro_multvta" _
-                                         & " From pedidos Inner Join productos On (productos.pro_id = pedidos.ped_prod And pedidos.ped_cli = " & frm_main.cliente _
-                                         & " And pedidos.ped_numero = ?)" _
+                                         & " From (pedidos Inner Join productos On (productos.pro_id = pedidos.ped_prod And pedidos.ped_cli = " & frm_main.cliente _
+                                         & " And pedidos.ped_numero = ?))" _
                                          & " Inner Join lineas On productos.pro_lin = lineas.lin_id" _
                                          & " Where ((" & SQL_C _
                                          & " And (lineas.lin_descrip = ?)))" _
@@ -579,8 +579,8 @@ Partial Public Class frm_pedido
                                          & " productos.pro_umanejo, productos.pro_precio, productos.pro_precio As pro_costo, productos.pro_ean, pedidos.ped_cant * productos.pro_precio As total," _
                                          & " productos.pro_volumen, productos.pro_iva, Iif (productos.pro_regulado = 0, 'N', 'S') As pro_regulado," _
                                          & " productos.pro_minvtaxped, productos.pro_maxvtamen, productos.pro_multvta" _
-                                         & " From pedidos Inner Join productos On (productos.pro_id = pedidos.ped_prod And pedidos.ped_cli = " & frm_main.cliente _
-                                         & " And pedidos.ped_numero = ?)" _
+                                         & " From (pedidos Inner Join productos On (productos.pro_id = pedidos.ped_prod And pedidos.ped_cli = " & frm_main.cliente _
+                                         & " And pedidos.ped_numero = ?))" _
                                          & " Inner Join lineas On productos.pro_lin = lineas.lin_id" _
                                          & " Where ((" & SQL_C _
                                          & " And (lineas.lin_descrip = ?)" _
@@ -592,8 +592,8 @@ Partial Public Class frm_pedido
                                          & " productos.pro_umanejo, productos.pro_precio, productos.pro_precio As pro_costo, productos.pro_ean, pedidos.ped_cant * productos.pro_precio As total," _
                                          & " productos.pro_volumen, productos.pro_iva, Iif (productos.pro_regulado = 0, 'N', 'S') As pro_regulado," _
                                          & " productos.pro_minvtaxped, productos.pro_maxvtamen, productos.pro_multvta" _
-                                         & " From pedidos Inner Join productos On (productos.pro_id = pedidos.ped_prod And pedidos.ped_cli = " & frm_main.cliente _
-                                         & " And pedidos.ped_numero = ?)" _
+                                         & " From (pedidos Inner Join productos On (productos.pro_id = pedidos.ped_prod And pedidos.ped_cli = " & frm_main.cliente _
+                                         & " And pedidos.ped_numero = ?))" _
                                          & " Inner Join lineas On productos.pro_lin = lineas.lin_id" _
                                          & " Where ((" & SQL_C _
                                          & " And (lineas.lin_descrip = ?)" _
@@ -635,8 +635,8 @@ Partial Public Class frm_pedido
                                      & " productos.pro_umanejo, productos.pro_precio, productos.pro_precio As pro_costo, productos.pro_ean, pedidos.ped_cant * productos.pro_precio As total," _
                                      & " productos.pro_volumen, productos.pro_iva, Iif (productos.pro_regulado = 0, 'N', 'S') As pro_regulado," _
                                      & " productos.pro_minvtaxped, productos.pro_maxvtamen, productos.pro_multvta" _
-                                     & " From pedidos Right Outer Join productos On (productos.pro_id = pedidos.ped_prod And pedidos.ped_cli = " & frm_main.cliente _
-                                     & " And pedidos.ped_numero = ?)" _
+                                     & " From (pedidos Right Outer Join productos On (productos.pro_id = pedidos.ped_prod And pedidos.ped_cli = " & frm_main.cliente _
+                                     & " And pedidos.ped_numero = ?))" _
                                      & " Inner Join lineas On productos.pro_lin = lineas.lin_id" _
                                      & " Where ((" & SQL_C _
                                      & " And (lineas.lin_descrip = ?)" _
@@ -652,8 +652,8 @@ Partial Public Class frm_pedido
                                              & " productos.pro_umanejo, productos.pro_precio, productos.pro_precio As pro_costo, productos.pro_ean, pedidos.ped_cant * productos.pro_precio As total," _
                                              & " productos.pro_volumen, productos.pro_iva, Iif (productos.pro_regulado = 0, 'N', 'S') As pro_regulado," _
                                              & " productos.pro_minvtaxped, productos.pro_maxvtamen, productos.pro_multvta" _
-                                             & " From pedidos Inner Join productos On (productos.pro_id = pedidos.ped_prod And pedidos.ped_cli = " & frm_main.cliente _
-                                             & " And pedidos.ped_numero = ?)" _
+                                             & " From (pedidos Inner Join productos On (productos.pro_id = pedidos.ped_prod And pedidos.ped_cli = " & frm_main.cliente _
+                                             & " And pedidos.ped_numero = ?))" _
                                              & " Inner Join lineas On productos.pro_lin = lineas.lin_id" _
                                              & " Where " & SQL_C _
                                              & " And (lineas.lin_descrip = ?)" _
@@ -668,8 +668,8 @@ Partial Public Class frm_pedido
                                          & " productos.pro_umanejo, productos.pro_precio, productos.pro_precio As pro_costo, productos.pro_ean, pedidos.ped_cant * productos.pro_precio As total," _
                                          & " productos.pro_volumen, productos.pro_iva, Iif (productos.pro_regulado = 0, 'N', 'S') As pro_regulado," _
                                          & " productos.pro_minvtaxped, productos.pro_maxvtamen, productos.pro_multvta" _
-                                         & " From pedidos Inner Join productos On (productos.pro_id = pedidos.ped_prod And pedidos.ped_cli = " & frm_main.cliente _
-                                         & " And pedidos.ped_numero = ?)" _
+                                         & " From (pedidos Inner Join productos On (productos.pro_id = pedidos.ped_prod And pedidos.ped_cli = " & frm_main.cliente _
+                                         & " And pedidos.ped_numero = ?))" _
                                          & " Inner Join lineas On productos.pro_lin = lineas.lin_id" _
                                          & " Where " & SQL_C _
                                          & " And productos.pro_cant > Iif(Isnull(pedidos.ped_cant), 0, -1)" _
@@ -684,8 +684,8 @@ Partial Public Class frm_pedido
                                          & " productos.pro_umanejo, productos.pro_precio, productos.pro_precio As pro_costo, productos.pro_ean, pedidos.ped_cant * productos.pro_precio As total," _
                                          & " productos.pro_volumen, productos.pro_iva, Iif (productos.pro_regulado = 0, 'N', 'S') As pro_regulado," _
                                          & " productos.pro_minvtaxped, productos.pro_maxvtamen, productos.pro_multvta" _
-                                         & " From pedidos Inner Join productos On (productos.pro_id = pedidos.ped_prod And pedidos.ped_cli = " & frm_main.cliente _
-                                         & " And pedidos.ped_numero = ?)" _
+                                         & " From (pedidos Inner Join productos On (productos.pro_id = pedidos.ped_prod And pedidos.ped_cli = " & frm_main.cliente _
+                                         & " And pedidos.ped_numero = ?))" _
                                          & " Inner Join lineas On productos.pro_lin = lineas.lin_id" _
                                          & " Where " & SQL_C _
                                          & " And productos.pro_cant > Iif(Isnull(pedidos.ped_cant), 0, -1)" _
@@ -702,8 +702,8 @@ Partial Public Class frm_pedido
                                          & " productos.pro_umanejo, productos.pro_precio, productos.pro_precio As pro_costo, productos.pro_ean, pedidos.ped_cant * productos.pro_precio As total," _
                                          & " productos.pro_volumen, productos.pro_iva, Iif (productos.pro_regulado = 0, 'N', 'S') As pro_regulado," _
                                          & " productos.pro_minvtaxped, productos.pro_maxvtamen, productos.pro_multvta" _
-                                         & " From pedidos Right Outer Join productos On (productos.pro_id = pedidos.ped_prod And pedidos.ped_cli = " & frm_main.cliente _
-                                         & " And pedidos.ped_numero = ?)" _
+                                         & " From (pedidos Right Outer Join productos On (productos.pro_id = pedidos.ped_prod And pedidos.ped_cli = " & frm_main.cliente _
+                                         & " And pedidos.ped_numero = ?))" _
                                          & " Inner Join lineas On productos.pro_lin = lineas.lin_id" _
                                          & " Where " & SQL_C _
                                          & " And (lineas.lin_descrip = ?)" _
@@ -716,8 +716,8 @@ Partial Public Class frm_pedido
                                          & " productos.pro_umanejo, productos.pro_precio, productos.pro_precio As pro_costo, productos.pro_ean, pedidos.ped_cant * productos.pro_precio As total," _
                                          & " productos.pro_volumen, productos.pro_iva, Iif (productos.pro_regulado = 0, 'N', 'S') As pro_regulado," _
                                          & " productos.pro_minvtaxped, productos.pro_maxvtamen, productos.pro_multvta" _
-                                         & " From pedidos Right Outer Join productos On (productos.pro_id = pedidos.ped_prod And pedidos.ped_cli = " & frm_main.cliente _
-                                         & " And pedidos.ped_numero = ?)" _
+                                         & " From (pedidos Right Outer Join productos On (productos.pro_id = pedidos.ped_prod And pedidos.ped_cli = " & frm_main.cliente _
+                                         & " And pedidos.ped_numero = ?))" _
                                          & " Inner Join lineas On productos.pro_lin = lineas.lin_id" _
                                          & " Where " & SQL_C _
                                          & " And productos.pro_cant > Iif(Isnull(pedidos.ped_cant), 0, -1)" _
@@ -732,8 +732,8 @@ Partial Public Class frm_pedido
                                          & " productos.pro_umanejo, productos.pro_precio, productos.pro_precio As pro_costo, productos.pro_ean, pedidos.ped_cant * productos.pro_precio As total," _
                                          & " productos.pro_volumen, productos.pro_iva, Iif (productos.pro_regulado = 0, 'N', 'S') As pro_regulado," _
                                          & " productos.pro_minvtaxped, productos.pro_maxvtamen, productos.pro_multvta" _
-                                         & " From pedidos Right Outer Join productos On (productos.pro_id = pedidos.ped_prod And pedidos.ped_cli = " & frm_main.cliente _
-                                         & " And pedidos.ped_numero = ?)" _
+                                         & " From (pedidos Right Outer Join productos On (productos.pro_id = pedidos.ped_prod And pedidos.ped_cli = " & frm_main.cliente _
+                                         & " And pedidos.ped_numero = ?))" _
                                          & " Inner Join lineas On productos.pro_lin = lineas.lin_id" _
                                          & " Where " & SQL_C _
                                          & " And productos.pro_cant > Iif(Isnull(pedidos.ped_cant), 0, -1)" _

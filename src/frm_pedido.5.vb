@@ -71,13 +71,13 @@ Partial Public Class frm_pedido
 
                         'Determinar el número FUERA 1
                         If frm_main.type = "Vendedor" Then
-                            Query = "Select Top 1 Iif(ped_prod, '') From pedidos Where ped_cli = ? And ped_numero = ?"
+                            Query = "Select Top 1 Iif(IsNull(ped_prod), '', ped_prod) From pedidos Where ped_cli = ? And ped_numero = ?"
                             numero = "V" & con_insta & String.Format("{0:000000}", Convert.ToInt32(con_corre - 1))
                         ElseIf frm_main.type = "Oficina" Then
-                            Query = "Select Top 1 Iif(ped_prod, '') From pedidos Where ped_cli = ? And ped_numero = ?"
+                            Query = "Select Top 1 Iif(IsNull(ped_prod), '', ped_prod) From pedidos Where ped_cli = ? And ped_numero = ?"
                             numero = "O" & con_insta & String.Format("{0:000000}", Convert.ToInt32(con_corre - 1))
                         ElseIf frm_main.type = "Cliente" Then
-                            Query = "Select Top 1 Iif(ped_prod, '') From pedidos Where ped_cli = ? And ped_numero = ?"
+                            Query = "Select Top 1 Iif(IsNull(ped_prod), '', ped_prod) From pedidos Where ped_cli = ? And ped_numero = ?"
                             numero = "C" & con_insta & String.Format("{0:000000}", Convert.ToInt32(con_corre - 1))
                         End If
                         cmd = New OleDbCommand(Query, conn)
@@ -102,7 +102,7 @@ Partial Public Class frm_pedido
                             cmd = New OleDbCommand(Query, conn)
                             cmd.Parameters.AddWithValue("@ped_cli", frm_main.cliente)
 
-                            Dim corre As String = String.Format("{0:000000}", Convert.ToInt32(Mid(cmd.ExecuteScalar(), 5)))
+                            Dim corre As String = String.Format("{0:000000}", Convert.ToInt32(cmd.ExecuteScalar()))
                             Query = "Update config Set con_corre = ? Where con_id = ?"
                             cmd = New OleDbCommand(Query, conn)
                             cmd.Parameters.AddWithValue("@con_corre", corre)

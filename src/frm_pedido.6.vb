@@ -55,15 +55,17 @@ Partial Public Class frm_pedido
         If max <> 0 Then
             Using cn As New OleDbConnection(ConfigurationManager.ConnectionStrings("cs_prinelia").ToString())
                 cn.Open()
-                sql = "Select Iif(cont_cant, 0) From controlados Where cont_codprod = ?"
+                sql = "Select Iif(IsNull(cont_cant), 0, cont_cant) From controlados Where cont_codprod = ?"
                 cmd = New OleDbCommand(sql, cn)
                 cmd.Parameters.AddWithValue("?", producto)
                 cant_controlada = CInt(cmd.ExecuteScalar())
                 ' Units already sent to this client for this product from four days ago through
-                ' tomorrow, compared as dd/MM/yyyy text.
-                sql = "Select Iif(Sum(ped_cant), 0) From pedidos Where ped_cli = " & My.Forms.frm_main.cliente & " And ped_prod = ? And ped_enviado = 1 And ped_fenv Between '" & DateAdd(DateInterval.Day, -4, Now).ToString("dd/MM/yyyy") & "' And '" & DateAdd(DateInterval.Day, 1, Now).ToString("dd/MM/yyyy") & "'"
+                ' tomorrow, each day from its midnight, compared as dates.
+                sql = "Select Iif(IsNull(Sum(ped_cant)), 0, Sum(ped_cant)) From pedidos Where ped_cli = " & My.Forms.frm_main.cliente & " And ped_prod = ? And ped_enviado = 1 And ped_fenv Between ? And ?"
                 cmd = New OleDbCommand(sql, cn)
                 cmd.Parameters.AddWithValue("?", producto)
+                cmd.Parameters.AddWithValue("?", DateAdd(DateInterval.Day, -4, Now).Date)
+                cmd.Parameters.AddWithValue("?", DateAdd(DateInterval.Day, 1, Now).Date)
                 cant_enviada = CInt(cmd.ExecuteScalar())
                 If cant_controlada + cant_enviada <> 0 Then
                     ' Remaining = max - (controlled + sent). For example, max 10, controlled 3 and

@@ -11,13 +11,15 @@ Partial Public Class frm_pedido
         Try
             Using Connection As New OleDbConnection(ConfigurationManager.ConnectionStrings("cs_prinelia").ToString)
                 Connection.Open()
+                ' Stock and order line change together: an error part way leaves both as they were.
+                Dim tr As OleDbTransaction = Connection.BeginTransaction()
 
                 ' Only the first matching order line is read, so the product is expected to appear
                 ' at most once per client and order number.
                 Dim sql As String = "Select * From pedidos Where ped_prod = ? And ped_cli = " & frm_main.cliente & " And ped_numero = ?"
                 Dim adaptador As New OleDb.OleDbDataAdapter
                 Dim data As New DataSet
-                Dim comando As New OleDbCommand(sql, Connection)
+                Dim comando As New OleDbCommand(sql, Connection, tr)
                 ' OleDb binds "?" markers by position, not by name, so parameters must be added in
                 ' the same order as the markers in the SQL.
                 comando.Parameters.AddWithValue("@ped_prod", dg_productos.Rows(e.RowIndex).Cells(1).Value.ToString)
@@ -35,7 +37,7 @@ Partial Public Class frm_pedido
                         ' one is applied. Every branch below starts from stock that already
                         ' includes it.
                         sql = "Update productos Set pro_cant = pro_cant + " & cant & " Where pro_id = ?"
-                        Dim cmd As OleDbCommand = New OleDbCommand(sql, Connection)
+                        Dim cmd As OleDbCommand = New OleDbCommand(sql, Connection, tr)
                         cmd.Parameters.AddWithValue("@pro_id", dg_productos.Rows(e.RowIndex).Cells(1).Value.ToString)
                         cmd.ExecuteNonQuery()
                         cmd = Nothing
@@ -48,7 +50,7 @@ Partial Public Class frm_pedido
                         ' stock was already restored above, so nothing else needs undoing.
                         If dg_productos.Rows(e.RowIndex).Cells(0).Value.ToString = "" Then
                             sql = "Delete * From pedidos Where ped_prod = ? And ped_cli = " & frm_main.cliente & " And ped_numero = ?"
-                            Dim cmd20 As OleDbCommand = New OleDbCommand(sql, Connection)
+                            Dim cmd20 As OleDbCommand = New OleDbCommand(sql, Connection, tr)
                             cmd20.Parameters.AddWithValue("@ped_prod", dg_productos.Rows(e.RowIndex).Cells(1).Value.ToString)
                             cmd20.Parameters.AddWithValue("@ped_numero", txt_pedido.Text)
                             cmd20.ExecuteNonQuery()
@@ -57,7 +59,7 @@ Partial Public Class frm_pedido
                             dg_productos.Rows(e.RowIndex).Cells(8).Value = DBNull.Value
                         ElseIf dg_productos.Rows(e.RowIndex).Cells(0).Value = "0" Then
                             sql = "Delete * From pedidos Where ped_prod = ? And ped_cli = " & frm_main.cliente & " And ped_numero = ?"
-                            Dim cmd20 As OleDbCommand = New OleDbCommand(sql, Connection)
+                            Dim cmd20 As OleDbCommand = New OleDbCommand(sql, Connection, tr)
                             cmd20.Parameters.AddWithValue("@ped_prod", dg_productos.Rows(e.RowIndex).Cells(1).Value.ToString)
                             cmd20.Parameters.AddWithValue("@ped_numero", txt_pedido.Text)
                             cmd20.ExecuteNonQuery()
@@ -67,7 +69,7 @@ Partial Public Class frm_pedido
                         Else
                             If existencia(Convert.ToInt32(dg_productos.Rows(e.RowIndex).Cells(0).Value), Convert.ToInt32(dg_productos.Rows(e.RowIndex).Cells(3).Value), Convert.ToInt32(dg_productos.Rows(e.RowIndex).Cells(12).Value), Convert.ToInt32(dg_productos.Rows(e.RowIndex).Cells(13).Value), Convert.ToInt32(dg_productos.Rows(e.RowIndex).Cells(14).Value), dg_productos.Rows(e.RowIndex).Cells(1).Value.ToString, dg_productos.Rows(e.RowIndex).Cells(4).Value.ToString, e.RowIndex) = True Then
                                 sql = "Update productos Set pro_cant = pro_cant - ? Where pro_id = ?"
-                                Dim cmd2 As OleDbCommand = New OleDbCommand(sql, Connection)
+                                Dim cmd2 As OleDbCommand = New OleDbCommand(sql, Connection, tr)
                                 cmd2.Parameters.AddWithValue("@pro_cant", Convert.ToInt32(dg_productos.Rows(e.RowIndex).Cells(0).Value))
                                 cmd2.Parameters.AddWithValue("@pro_id", dg_productos.Rows(e.RowIndex).Cells(1).Value.ToString)
                                 cmd2.ExecuteNonQuery()
@@ -76,17 +78,17 @@ Partial Public Class frm_pedido
                                 ' Worked example: price 50, quantity 4, con_dpp 10, tax rate 16
                                 ' gives ped_total 200, ped_pp 20 and ped_iva (200 - 20) * 0.16 =
                                 ' 28.8.
-                                sql = "Update pedidos Set ped_cant = ?, " & _
-                                        "ped_precio = " & Convert.ToDouble(dg_productos.Rows(e.RowIndex).Cells(5).Value.ToString) & ", " & _
-                                        "ped_total = " & (Convert.ToDouble(dg_productos.Rows(e.RowIndex).Cells(5).Value.ToString) * Convert.ToInt16(dg_productos.Rows(e.RowIndex).Cells(0).Value)) & ", " & _
-                                        "ped_pp = " & (Convert.ToDouble(dg_productos.Rows(e.RowIndex).Cells(5).Value.ToString) * Convert.ToInt16(dg_productos.Rows(e.RowIndex).Cells(0).Value) * (con_dpp / 100)) & ", " & _
-                                        "ped_iva = " & ((Convert.ToDouble(dg_productos.Rows(e.RowIndex).Cells(5).Value.ToString) * Convert.ToInt16(dg_productos.Rows(e.RowIndex).Cells(0).Value)) - (Convert.ToDouble(dg_productos.Rows(e.RowIndex).Cells(5).Value.ToString) * Convert.ToInt16(dg_productos.Rows(e.RowIndex).Cells(0).Value) * (con_dpp / 100))) * (CType(dg_productos.Rows(e.RowIndex).Cells(10).Value.ToString, Double) / 100) & _
+                                sql = "Update pedidos Set ped_cant = ?, ped_precio = ?, ped_total = ?, ped_pp = ?, ped_iva = ?" & _
                                         " Where ped_prod = ? And ped_cli = " & frm_main.cliente & " And ped_numero = ?"
 
-                                Dim cmd24 As OleDbCommand = New OleDbCommand(sql, Connection)
-                                ' Positional parameter order: ped_cant, then ped_prod, then
-                                ' ped_numero, matching the three "?" markers.
+                                Dim cmd24 As OleDbCommand = New OleDbCommand(sql, Connection, tr)
+                                ' Positional parameter order: ped_cant, the four amounts, then
+                                ' ped_prod and ped_numero, matching the "?" markers.
                                 cmd24.Parameters.AddWithValue("@ped_cant", Convert.ToInt32(dg_productos.Rows(e.RowIndex).Cells(0).Value))
+                                cmd24.Parameters.AddWithValue("@ped_precio", Convert.ToDouble(dg_productos.Rows(e.RowIndex).Cells(5).Value.ToString))
+                                cmd24.Parameters.AddWithValue("@ped_total", (Convert.ToDouble(dg_productos.Rows(e.RowIndex).Cells(5).Value.ToString) * Convert.ToInt16(dg_productos.Rows(e.RowIndex).Cells(0).Value)))
+                                cmd24.Parameters.AddWithValue("@ped_pp", (Convert.ToDouble(dg_productos.Rows(e.RowIndex).Cells(5).Value.ToString) * Convert.ToInt16(dg_productos.Rows(e.RowIndex).Cells(0).Value) * (con_dpp / 100)))
+                                cmd24.Parameters.AddWithValue("@ped_iva", ((Convert.ToDouble(dg_productos.Rows(e.RowIndex).Cells(5).Value.ToString) * Convert.ToInt16(dg_productos.Rows(e.RowIndex).Cells(0).Value)) - (Convert.ToDouble(dg_productos.Rows(e.RowIndex).Cells(5).Value.ToString) * Convert.ToInt16(dg_productos.Rows(e.RowIndex).Cells(0).Value) * (con_dpp / 100))) * (CType(dg_productos.Rows(e.RowIndex).Cells(10).Value.ToString, Double) / 100))
                                 cmd24.Parameters.AddWithValue("@ped_prod", dg_productos.Rows(e.RowIndex).Cells(1).Value.ToString)
                                 cmd24.Parameters.AddWithValue("@ped_numero", txt_pedido.Text)
                                 cmd24.ExecuteNonQuery()
@@ -101,7 +103,7 @@ Partial Public Class frm_pedido
                                 dg_productos.Rows(e.RowIndex).Cells(0).Value = cant
 
                                 sql = "Update productos Set pro_cant = pro_cant - " & cant & " Where pro_id = ?"
-                                Dim cmd22 As OleDbCommand = New OleDbCommand(sql, Connection)
+                                Dim cmd22 As OleDbCommand = New OleDbCommand(sql, Connection, tr)
                                 cmd22.Parameters.AddWithValue("@pro_id", dg_productos.Rows(e.RowIndex).Cells(1).Value.ToString)
                                 cmd22.ExecuteNonQuery()
                                 cmd22 = Nothing
@@ -111,6 +113,7 @@ Partial Public Class frm_pedido
                                 dg_productos.Rows(e.RowIndex).Cells(8).Value = dg_productos.Rows(e.RowIndex).Cells(6).Value * dg_productos.Rows(e.RowIndex).Cells(0).Value
                                 ' Leaves without calling totales(), because the order amounts are
                                 ' back to what they were before the edit.
+                                tr.Commit()
                                 Connection.Close()
                                 Exit Sub
                             End If
@@ -130,7 +133,7 @@ Partial Public Class frm_pedido
                         Else
                             If existencia(Convert.ToInt32(dg_productos.Rows(e.RowIndex).Cells(0).Value), Convert.ToInt32(dg_productos.Rows(e.RowIndex).Cells(3).Value), Convert.ToInt32(dg_productos.Rows(e.RowIndex).Cells(12).Value), Convert.ToInt32(dg_productos.Rows(e.RowIndex).Cells(13).Value), Convert.ToInt32(dg_productos.Rows(e.RowIndex).Cells(14).Value), dg_productos.Rows(e.RowIndex).Cells(1).Value.ToString, dg_productos.Rows(e.RowIndex).Cells(4).Value.ToString, e.RowIndex) = True Then
                                 sql = "Update productos Set pro_cant = pro_cant - ? Where pro_id = ?"
-                                Dim cmd2 As OleDbCommand = New OleDbCommand(sql, Connection)
+                                Dim cmd2 As OleDbCommand = New OleDbCommand(sql, Connection, tr)
                                 cmd2.Parameters.AddWithValue("@pro_cant", Convert.ToInt32(dg_productos.Rows(e.RowIndex).Cells(0).Value))
                                 cmd2.Parameters.AddWithValue("@pro_id", dg_productos.Rows(e.RowIndex).Cells(1).Value.ToString)
                                 cmd2.ExecuteNonQuery()
@@ -143,19 +146,11 @@ Partial Public Class frm_pedido
                                 Else
                                     inactivo = 0
                                 End If
-                                ' The Values list mixes literal numbers and "?" markers. Only
-                                ' ped_numero, ped_prod, ped_descrip and ped_cant are bound, in
-                                ' that order.
+                                ' The Values list binds ped_numero, ped_prod, ped_descrip, ped_cant and the
+                                ' four amounts to its "?" markers, in that order.
                                 sql = "Insert Into pedidos (ped_cli, ped_numero, ped_prod, ped_descrip, ped_cant, ped_precio, ped_total, ped_pp, ped_iva, ped_fcre, ped_fenv, ped_enviado, ped_inactivo) " & _
                                         "Values (" & frm_main.cliente & ", " & _
-                                        "?, " & _
-                                        "?, " & _
-                                        "?, " & _
-                                        "?, " & _
-                                        Convert.ToDouble(dg_productos.Rows(e.RowIndex).Cells(5).Value.ToString) & ", " & _
-                                        (Convert.ToDouble(dg_productos.Rows(e.RowIndex).Cells(5).Value.ToString) * Convert.ToInt16(dg_productos.Rows(e.RowIndex).Cells(0).Value)) & ", " & _
-                                        (Convert.ToDouble(dg_productos.Rows(e.RowIndex).Cells(5).Value.ToString) * Convert.ToInt16(dg_productos.Rows(e.RowIndex).Cells(0).Value) * (con_dpp / 100)) & ", " & _
-                                        ((Convert.ToDouble(dg_productos.Rows(e.RowIndex).Cells(5).Value.ToString) * Convert.ToInt16(dg_productos.Rows(e.RowIndex).Cells(0).Value)) - (Convert.ToDouble(dg_productos.Rows(e.RowIndex).Cells(5).Value.ToString) * Convert.ToInt16(dg_productos.Rows(e.RowIndex).Cells(0).Value) * (con_dpp / 100))) * (CType(dg_productos.Rows(e.RowIndex).Cells(10).Value.ToString, Double) / 100) & ", " & _
+                                        "?, ?, ?, ?, ?, ?, ?, ?, " & _
                                         "'"
                                 Dim d As Date = DateTime.Now
                                 ' The creation date goes in as a quoted dd/MM/yyyy HH:mm:ss
@@ -163,11 +158,15 @@ Partial Public Class frm_pedido
                                 sql &= d.ToString("dd/MM/yyyy HH:mm:ss") & "', " &
                                         "Null, " & _
                                         "0, " & inactivo & ")"
-                                Dim cmd2_ As OleDbCommand = New OleDbCommand(sql, Connection)
+                                Dim cmd2_ As OleDbCommand = New OleDbCommand(sql, Connection, tr)
                                 cmd2_.Parameters.AddWithValue("@ped_numero", txt_pedido.Text)
                                 cmd2_.Parameters.AddWithValue("@ped_prod", dg_productos.Rows(e.RowIndex).Cells(1).Value.ToString)
                                 cmd2_.Parameters.AddWithValue("@ped_descrip", dg_productos.Rows(e.RowIndex).Cells(2).Value.ToString)
                                 cmd2_.Parameters.AddWithValue("@ped_cant", Convert.ToInt32(dg_productos.Rows(e.RowIndex).Cells(0).Value))
+                                cmd2_.Parameters.AddWithValue("@ped_precio", Convert.ToDouble(dg_productos.Rows(e.RowIndex).Cells(5).Value.ToString))
+                                cmd2_.Parameters.AddWithValue("@ped_total", (Convert.ToDouble(dg_productos.Rows(e.RowIndex).Cells(5).Value.ToString) * Convert.ToInt16(dg_productos.Rows(e.RowIndex).Cells(0).Value)))
+                                cmd2_.Parameters.AddWithValue("@ped_pp", (Convert.ToDouble(dg_productos.Rows(e.RowIndex).Cells(5).Value.ToString) * Convert.ToInt16(dg_productos.Rows(e.RowIndex).Cells(0).Value) * (con_dpp / 100)))
+                                cmd2_.Parameters.AddWithValue("@ped_iva", ((Convert.ToDouble(dg_productos.Rows(e.RowIndex).Cells(5).Value.ToString) * Convert.ToInt16(dg_productos.Rows(e.RowIndex).Cells(0).Value)) - (Convert.ToDouble(dg_productos.Rows(e.RowIndex).Cells(5).Value.ToString) * Convert.ToInt16(dg_productos.Rows(e.RowIndex).Cells(0).Value) * (con_dpp / 100))) * (CType(dg_productos.Rows(e.RowIndex).Cells(10).Value.ToString, Double) / 100))
                                 cmd2_.ExecuteNonQuery()
                                 cmd2_ = Nothing
 
@@ -183,14 +182,16 @@ Partial Public Class frm_pedido
                     End If
                 End If
 
+                ' Committed first, since totales reads the order through its own connection.
+                tr.Commit()
                 ' Runs after every path that does not exit early.
                 totales()
 
                 Connection.Close()
             End Using
         Catch ex As Exception
-            ' Any failure partway through (conversion, overflow, database) is only shown in a
-            ' message box. Updates that already ran are not rolled back.
+            ' Any failure partway through (conversion, overflow, database) is shown in a message
+            ' box; the transaction is not committed, so the updates that already ran are undone.
             MessageBox.Show(ex.Message, "dg_productos_CellEndEdit", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub

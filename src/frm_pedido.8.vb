@@ -28,8 +28,9 @@ Partial Public Class frm_pedido
                 ' Len(Nothing) is 0.
                 If Not IsNothing(linea_pedido) And Len(linea_pedido) > 0 Then
                     ' Each line is expected as a code, a tab, then a quantity. Only the first tab
-                    ' splits the line.
+                    ' splits the line; one without a tab is a code with no quantity.
                     separa = InStr(linea_pedido, vbTab, CompareMethod.Text)
+                    If separa = 0 Then separa = Len(linea_pedido) + 1
                     prod = Trim$(Mid(linea_pedido, 1, separa - 1))
                     If Not IsNumeric(Trim$(Mid(linea_pedido, separa + 1))) Then
                         Me.dg_rechazo.Rows.Add(prod, "", Trim$(Mid(linea_pedido, separa + 1)), "Cantidad incorrecta")
@@ -104,7 +105,7 @@ Partial Public Class frm_pedido
                                 If existencia = "" Then
                                     Me.dg_rechazo.Rows.Add(prod, descrip, cantidad, "No existe")
                                     Me.btn_rechazo.Enabled = True
-                                ElseIf Int(existencia) = 0 And (frm_main.type <> "Vendedor" And frm_main.type <> "Oficina") Then
+                                ElseIf Int(existencia) <= 0 And (frm_main.type <> "Vendedor" And frm_main.type <> "Oficina") Then
                                     Me.dg_rechazo.Rows.Add(prod, descrip, cantidad, "Sin existencia")
                                     Me.btn_rechazo.Enabled = True
                                 ElseIf (cantidad > Int(existencia)) And (frm_main.type <> "Vendedor" And frm_main.type <> "Oficina") Then
@@ -273,9 +274,15 @@ Partial Public Class frm_pedido
                         ' total = precio × cant; ped_pp = total × con_dpp / 100; ped_iva = (total
                         ' - ped_pp) × pctiva / 100. For example, precio 10, cant 3, con_dpp 5 and
                         ' pctiva 16 give total 30, ped_pp 1.5 and ped_iva 4.56.
-                        consulta = "Update pedidos Set ped_cant = " & cant & ", ped_precio = " & Convert.ToDouble(precio) & ", ped_total = " & Convert.ToDouble(precio * Convert.ToInt16(cant)) & ", ped_pp = " & Convert.ToDouble((precio * Convert.ToInt16(cant)) * (Me.con_dpp / 100)) & ", ped_iva = " & Convert.ToDouble(((precio * Convert.ToInt16(cant)) - ((precio * Convert.ToInt16(cant)) * (Me.con_dpp / 100))) * (pctiva / 100)) & " Where ped_prod = ? And ped_cli = " & frm_main.cliente & " And " & "ped_numero = ?"
+                        consulta = "Update pedidos Set ped_cant = ?, ped_precio = ?, ped_total = ?, ped_pp = ?, ped_iva = ? Where ped_prod = ? And ped_cli = " & frm_main.cliente & " And " & "ped_numero = ?"
                         cms = New OleDb.OleDbCommand(consulta, cn)
-                        ' Same positional order as the WHERE clause: product, then order number.
+                        ' Same positional order as the ? marks: the quantity and the four amounts,
+                        ' then product and order number.
+                        cms.Parameters.AddWithValue("@cant", cant)
+                        cms.Parameters.AddWithValue("@precio", Convert.ToDouble(precio))
+                        cms.Parameters.AddWithValue("@total", Convert.ToDouble(precio * Convert.ToInt16(cant)))
+                        cms.Parameters.AddWithValue("@pp", Convert.ToDouble((precio * Convert.ToInt16(cant)) * (Me.con_dpp / 100)))
+                        cms.Parameters.AddWithValue("@iva", Convert.ToDouble(((precio * Convert.ToInt16(cant)) - ((precio * Convert.ToInt16(cant)) * (Me.con_dpp / 100))) * (pctiva / 100)))
                         cms.Parameters.AddWithValue("@prod", prod)
                         cms.Parameters.AddWithValue("@numero", Me.txt_pedido.Text)
                         cms.ExecuteNonQuery()
@@ -294,15 +301,20 @@ Partial Public Class frm_pedido
                             inac = 0
                         End If
                         ' OLE DB parameters are positional, so the Add calls below must follow the
-                        ' order of the ? marks: numero, prod, descrip. A new line is stored as not
-                        ' sent: ped_fenv Null and ped_enviado 0. Its creation time is stored as
-                        ' dd/MM/yyyy HH:mm:ss text.
-                        consulta = "Insert Into pedidos (ped_cli, ped_numero, ped_prod, ped_descrip, ped_cant, ped_precio, ped_total, ped_pp, ped_iva, ped_fcre, ped_fenv, ped_enviado, ped_inactivo) Values (" & frm_main.cliente & ", ?, ?, ?, " & cant & ", " & Convert.ToDouble(precio) & ", " & Convert.ToDouble(precio * Convert.ToInt16(cant)) & ", " & Convert.ToDouble((precio * Convert.ToInt16(cant)) * (Me.con_dpp / 100)) & ", " & Convert.ToDouble(((precio * Convert.ToInt16(cant)) - ((precio * Convert.ToInt16(cant)) * (Me.con_dpp / 100))) * (pctiva / 100)) & ", '" & Date.Now.ToString("dd/MM/yyyy HH:mm:ss") & "', Null, 0, " & inac & ")"
+                        ' order of the ? marks: numero, prod, descrip, the quantity and the four
+                        ' amounts. A new line is stored as not sent: ped_fenv Null and ped_enviado
+                        ' 0. Its creation time is stored as dd/MM/yyyy HH:mm:ss text.
+                        consulta = "Insert Into pedidos (ped_cli, ped_numero, ped_prod, ped_descrip, ped_cant, ped_precio, ped_total, ped_pp, ped_iva, ped_fcre, ped_fenv, ped_enviado, ped_inactivo) Values (" & frm_main.cliente & ", ?, ?, ?, ?, ?, ?, ?, ?, '" & Date.Now.ToString("dd/MM/yyyy HH:mm:ss") & "', Null, 0, " & inac & ")"
                         cms = New OleDb.OleDbCommand(consulta, cn)
                         cms.Parameters.AddWithValue("@numero", Me.txt_pedido.Text)
                         cms.Parameters.AddWithValue("@prod", prod)
                         ' If the description lookup found nothing, an empty description is stored.
                         cms.Parameters.AddWithValue("@descrip", If(descrip, ""))
+                        cms.Parameters.AddWithValue("@cant", cant)
+                        cms.Parameters.AddWithValue("@precio", Convert.ToDouble(precio))
+                        cms.Parameters.AddWithValue("@total", Convert.ToDouble(precio * Convert.ToInt16(cant)))
+                        cms.Parameters.AddWithValue("@pp", Convert.ToDouble((precio * Convert.ToInt16(cant)) * (Me.con_dpp / 100)))
+                        cms.Parameters.AddWithValue("@iva", Convert.ToDouble(((precio * Convert.ToInt16(cant)) - ((precio * Convert.ToInt16(cant)) * (Me.con_dpp / 100))) * (pctiva / 100)))
                         cms.ExecuteNonQuery()
                         cms = Nothing
                     End If

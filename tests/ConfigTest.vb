@@ -21,6 +21,13 @@ Public Class ConfigTest
     <Test>
     Public Sub AgregaClienteConClaveCifradaYCarpetas()
         Llenar("farmacia uno", "c1234", "000005")
+        ' The installation number box left empty stays empty.
+        With Formas.frm_config.txt_nroinstal
+            .Text = ""
+            Disparar(Formas.frm_config.txt_nroinstal, "Leave", EventArgs.Empty)
+            Assert.That(.Text, [Is].Empty)
+            .Text = "002"
+        End With
         Formas.frm_config.btn_add.PerformClick()
         Assert.That(Valor("Select con_nombre From config"), [Is].EqualTo("FARMACIA UNO"))
         Assert.That(Valor("Select con_pass From config"), [Is].Not.EqualTo("4321"))
@@ -79,10 +86,13 @@ Public Class ConfigTest
             .btn_del.PerformClick()
             Assert.That(Valor("Select Count(*) From config"), [Is].EqualTo(2))
             Sql("Delete From pedidos")
+            ' The login box edited to the other client's: the loaded client's folders go.
+            .txt_login.Text = "c1111"
             Responder(DialogResult.Yes)
             .btn_del.PerformClick()
             Assert.That(Valor("Select Count(*) From config"), [Is].EqualTo(1))
             Assert.That(IO.Directory.Exists(IO.Path.Combine(Carpeta, "Pedidos", "c2222")), [Is].False)
+            Assert.That(IO.Directory.Exists(IO.Path.Combine(Carpeta, "Pedidos", "c1111")))
             .dg_config.Rows(0).Selected = True
             Disparar(.dg_config, "DoubleClick", EventArgs.Empty)
             Responder(DialogResult.Yes, DialogResult.OK)

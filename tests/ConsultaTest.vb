@@ -29,9 +29,11 @@ Public Class ConsultaTest
         Assert.That(Vistos, [Is].EqualTo({"No puede eliminar el pedido porque ya fue enviado"}))
         con.dg_conpedido.Rows(0).Selected = False
         con.dg_conpedido.Rows(2).Selected = True
+        ' Another client's order under the same number stays.
+        Sql("Insert Into pedidos (ped_cli, ped_numero, ped_prod, ped_cant) Values (2, 'C001000003', 'P1', 1)")
         Responder(DialogResult.Yes)
         con.btn_del.PerformClick()
-        Assert.That(Valor("Select Count(*) From pedidos Where ped_numero = 'C001000003'"), [Is].EqualTo(0))
+        Assert.That(Valor("Select group_concat(ped_cli) From pedidos Where ped_numero = 'C001000003'"), [Is].EqualTo("2"))
         con.dg_conpedido.Rows(0).Selected = True
         Disparar(con.dg_conpedido, "DoubleClick", EventArgs.Empty)
         Application.DoEvents()
@@ -47,6 +49,8 @@ Public Class ConsultaTest
 
     <Test>
     Public Sub ReportesDeLosPedidosEnviadosEnElRango()
+        ' Shipped at midnight on the day after a "Hasta" of 19 November.
+        Sql("Update pedidos Set ped_fenv = '2026-11-20 00:00:00' Where ped_numero = 'C001000002'")
         main.mnu_pedxcli.PerformClick()
         With Formas.frm_parametros
             .dtp_desde.Value = #11/1/2026#
@@ -62,6 +66,9 @@ Public Class ConsultaTest
         Formas.frm_parametros.btn_run.PerformClick()
         ' A product's amount is the sum of its lines in the sent orders: 20 and 10.
         Assert.That(Hoja(), Does.Contain("P1" & vbTab & "X" & vbTab & "3" & vbTab & "1" & vbTab & "30" & vbLf))
+        Formas.frm_parametros.dtp_hasta.Value = #11/19/2026#
+        Formas.frm_parametros.btn_run.PerformClick()
+        Assert.That(Hoja(), Does.Contain("P1" & vbTab & "X" & vbTab & "2" & vbTab & "1" & vbTab & "20" & vbLf))
         Assert.That(Vistos, [Is].Empty)
     End Sub
 

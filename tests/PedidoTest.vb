@@ -61,6 +61,10 @@ Public Class PedidoTest
         Disparar(ped.txt_producto, "KeyUp", New KeyEventArgs(Keys.A))
         Assert.That(Productos(), [Is].EqualTo({"P2"}))
         Assert.That(ped.txt_producto.Focused)
+        ' F1 with no product listed shows no picture.
+        ped.txt_producto.Text = "zzz"
+        Disparar(ped.txt_producto, "KeyUp", New KeyEventArgs(Keys.A))
+        Disparar(ped, "KeyDown", New KeyEventArgs(Keys.F1))
         ped.txt_producto.Text = ""
         ped.cargar("<Todos>", "EP3")
         Assert.That(Productos(), [Is].EqualTo({"P3"}))
@@ -78,18 +82,49 @@ Public Class PedidoTest
     End Sub
 
     <Test>
+    Public Sub AlAbrirSeSaltaLaLineaCortaDelAvisoYUnErrorCierraElPedido()
+        ped.Close()
+        Dim aviso = IO.Path.Combine(Carpeta, "EdoCta", "c1234", "inactivo.txt")
+        IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(aviso))
+        IO.File.WriteAllLines(aviso, {"", "SC|"})
+        Responder(DialogResult.OK)
+        main.mnu_pedido.PerformClick()
+        IO.File.Delete(aviso)
+        ped = Formas.frm_pedido
+        Assert.That(Vistos.Single(), Does.StartWith("Disculpe"))
+        Assert.That(ped.cmb_lineas.Items.Cast(Of String).Skip(3), [Is].EqualTo({"CREMAS", "JABONES"}))
+        ' Without its configuration (no discount) the screen closes and takes no order number.
+        ped.Close()
+        Sql("Update config Set con_dpp = Null")
+        Responder(DialogResult.OK)
+        main.mnu_pedido.PerformClick()
+        Application.DoEvents()
+        Assert.That(Formas.frm_pedido.Visible Or main.openPedido, [Is].False)
+        Assert.That(Valor("Select con_corre From config"), [Is].EqualTo("000001"))
+    End Sub
+
+    ' Under a culture that writes decimals with a comma.
+    <Test, SetCulture("es-ES")>
     Public Sub GuardaLineaDescuentaExistenciaYTotaliza()
         Pedir("P1", 3)
         Assert.That(Valor("Select pro_cant From productos Where pro_id = 'P1'"), [Is].EqualTo(47))
         Assert.That(Valor("Select ped_cant || '|' || ped_total || '|' || ped_pp || '|' || ped_iva || '|' || ped_enviado From pedidos"), [Is].EqualTo("3|30.0|3.0|4.32|0"))
         Assert.That(CDate(Valor("Select ped_fcre From pedidos")), [Is].EqualTo(Date.Now).Within(1).Minutes)
-        Assert.That(ped.txt_unidades.Text & " " & ped.txt_renglones.Text & " " & ped.txt_total.Text, [Is].EqualTo("3 1 31.32"))
+        Assert.That(ped.txt_unidades.Text & " " & ped.txt_renglones.Text & " " & ped.txt_total.Text, [Is].EqualTo("3 1 31,32"))
         Pedir("P1", 5)
-        Assert.That(Valor("Select pro_cant From productos Where pro_id = 'P1'"), [Is].EqualTo(45))
+        Assert.That(Valor("Select pro_cant || '|' || ped_iva From productos, pedidos Where pro_id = 'P1'"), [Is].EqualTo("45|7.2"))
         Pedir("P1", "0")
         Assert.That(Valor("Select Count(*) From pedidos"), [Is].EqualTo(0))
         Assert.That(Valor("Select pro_cant From productos Where pro_id = 'P1'"), [Is].EqualTo(50))
         Assert.That(Vistos, [Is].Empty)
+        ' A line that cannot be saved (a quantity beyond Int16) leaves the stock as it was.
+        Sql("Update productos Set pro_cant = 40000 Where pro_id = 'P4'")
+        ped.cargar("<Todos>", "")
+        Responder(DialogResult.OK)
+        Pedir("P4", 40000)
+        Assert.That(Vistos, Has.Count.EqualTo(1))
+        Assert.That(Valor("Select pro_cant From productos Where pro_id = 'P4'"), [Is].EqualTo(40000))
+        Assert.That(Valor("Select Count(*) From pedidos"), [Is].EqualTo(0))
     End Sub
 
     <Test>
@@ -208,18 +243,20 @@ Public Class PedidoTest
         Assert.That(Vistos, [Is].Empty)
     End Sub
 
-    <Test>
+    ' Under a culture that writes decimals with a comma.
+    <Test, SetCulture("es-ES")>
     Public Sub CargaArchivoConRechazosYGeneraFallas()
         Sql("Insert Into codbarras Values ('P3', 'B3')")
+        Sql("Insert Into productos (pro_id, pro_descrip, pro_cant) Values ('P5', 'NEGATIVO', -2)")
         Dim archivo = IO.Path.Combine(Carpeta, "carga.txt")
-        IO.File.WriteAllLines(archivo, {"P1" & vbTab & "3", "EP2" & vbTab & "6", "B3" & vbTab & "10", "", "XX" & vbTab & "2", "P4" & vbTab & "1", "P1" & vbTab & "dos", "P2" & vbTab & "40000"})
+        IO.File.WriteAllLines(archivo, {"P1" & vbTab & "3", "EP2" & vbTab & "6", "B3" & vbTab & "10", "", "P2", "XX" & vbTab & "2", "P4" & vbTab & "1", "P5" & vbTab & "1", "P1" & vbTab & "dos", "P2" & vbTab & "40000"})
         Responder(archivo)
         ped.btn_cargaped.PerformClick()
         Assert.That(Valor("Select group_concat(ped_prod || ':' || ped_cant) From (Select * From pedidos Order By ped_prod)"), [Is].EqualTo("P1:3,P2:6,P3:8"))
         Assert.That(Valor("Select pro_cant From productos Where pro_id = 'P3'"), [Is].EqualTo(0))
         Assert.That(ped.chb_pedido.Checked And ped.btn_rechazo.Enabled)
         Dim rechazos = ped.dg_rechazo.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).Select(Function(r) String.Join("|", r.Cells.Cast(Of DataGridViewCell).Select(Function(c) Convert.ToString(c.Value)))).ToArray()
-        Assert.That(rechazos, [Is].EqualTo({"B3|1 COMBO CREMAS|2|Existencia incompleta", "XX||2|No existe", "P4|JABON SIN STOCK|1|Sin existencia", "P1||dos|Cantidad incorrecta", "P2||40000|Cantidad incorrecta"}))
+        Assert.That(rechazos, [Is].EqualTo({"B3|1 COMBO CREMAS|2|Existencia incompleta", "P2|||Cantidad incorrecta", "XX||2|No existe", "P4|JABON SIN STOCK|1|Sin existencia", "P5|NEGATIVO|1|Sin existencia", "P1||dos|Cantidad incorrecta", "P2||40000|Cantidad incorrecta"}))
         ped.btn_rechazo.PerformClick()
         ped.btn_generar.PerformClick()
         Assert.That(IO.File.ReadAllLines(IO.Path.Combine(Carpeta, "cargaFALLA.txt")), [Is].EqualTo({"C?digo" & vbTab & "Producto" & vbTab & "Cantidad" & vbTab & "Observaciones"}.Concat(rechazos.Select(Function(r) r.Replace("|", vbTab)))))

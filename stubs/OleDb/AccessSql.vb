@@ -1,6 +1,7 @@
 ' Part of the Access engine stand-in (see OleDb.vb): rewrites the Access SQL the program issues into
-' SQLite's, outside string literals: Select Top n, Delete *, IsNull(x), the two-argument Iif(x, y)
-' (x, or y where x is Null), Mid, + between text, and dd/MM/yyyy date literals.
+' SQLite's, outside string literals: Select Top n, Delete *, IsNull(x), Mid, + between text, and
+' dd/MM/yyyy date literals. Iif is SQLite's own, which takes three arguments as Access's does; more
+' than two tables joined without parentheses are refused, as Access refuses them.
 Imports System.Globalization
 Imports System.Text.RegularExpressions
 Imports Mono.Data.Sqlite
@@ -25,6 +26,14 @@ Namespace Global.System.Data.OleDb
 
         Friend Function Traducir(ByVal sql As String, ByVal valores As List(Of Object)) As String
             Dim t = Piezas(sql)
+            ' Access joins a third table only to a join set in parentheses.
+            Dim abiertos = 0, juntas = 0
+            For Each p In t
+                If p = "(" Then abiertos += 1
+                If p = ")" Then abiertos -= 1
+                If Es(p, "Join") AndAlso abiertos = 0 Then juntas += 1
+            Next
+            If juntas > 1 Then Throw New InvalidOperationException("Error de sintaxis (falta operador) en la expresión de consulta.")
             Dim limite As String = ""
             Dim parametro As Integer = 0
             Dim i As Integer = 0
@@ -46,20 +55,15 @@ Namespace Global.System.Data.OleDb
                     t(i) = "||"
                 ElseIf Es(p, "Mid") AndAlso t(i + 1) = "(" Then
                     t(i) = "substr"
-                ElseIf (Es(p, "IsNull") OrElse Es(p, "Iif")) AndAlso t(i + 1) = "(" Then
-                    Dim cierra = i + 1, nivel = 0, comas = 0
+                ElseIf Es(p, "IsNull") AndAlso t(i + 1) = "(" Then
+                    Dim cierra = i + 1, nivel = 0
                     Do
                         If t(cierra) = "(" Then nivel += 1
                         If t(cierra) = ")" Then nivel -= 1
-                        If t(cierra) = "," AndAlso nivel = 1 Then comas += 1
                         cierra += 1
                     Loop Until nivel = 0
-                    If Es(p, "IsNull") Then
-                        t(cierra - 1) = ") IS NULL)"
-                        t(i) = "("
-                    ElseIf comas = 1 Then
-                        t(i) = "IfNull"
-                    End If
+                    t(cierra - 1) = ") IS NULL)"
+                    t(i) = "("
                 End If
                 i += 1
             End While

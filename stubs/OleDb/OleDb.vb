@@ -66,6 +66,12 @@ Namespace Global.System.Data.OleDb
             End If
         End Sub
 
+        ' SQLite's transaction spans the connection, so every command on it takes part; one not
+        ' committed is rolled back when the connection closes.
+        Public Function BeginTransaction() As OleDbTransaction
+            Return New OleDbTransaction With {.sqlite = sqlite.BeginTransaction()}
+        End Function
+
         Public Sub Close()
             If sqlite IsNot Nothing Then sqlite.Dispose()
             sqlite = Nothing
@@ -73,6 +79,14 @@ Namespace Global.System.Data.OleDb
 
         Public Sub Dispose() Implements IDisposable.Dispose
             Close()
+        End Sub
+    End Class
+
+    Public Class OleDbTransaction
+        Friend sqlite As SqliteTransaction
+
+        Public Sub Commit()
+            sqlite.Commit()
         End Sub
     End Class
 
@@ -88,6 +102,10 @@ Namespace Global.System.Data.OleDb
         Public Sub New(ByVal cmdText As String, ByVal connection As OleDbConnection)
             CommandText = cmdText
             Me.Connection = connection
+        End Sub
+
+        Public Sub New(ByVal cmdText As String, ByVal connection As OleDbConnection, ByVal transaction As OleDbTransaction)
+            Me.New(cmdText, connection)
         End Sub
 
         ' Nothing when no row comes back, DBNull for a Null in a row.
