@@ -89,7 +89,7 @@ Partial Public Class frm_pedido
                     frm_main.lbl_mensaje.Text = "Estado: Actualizando información ... " & vbCr & "Por favor espere, este proceso puede demorar unos minutos"
                     My.Application.DoEvents()
                     Dim sw As New StreamWriter(AppDomain.CurrentDomain.BaseDirectory & "stats", False, Encoding.ASCII)
-                    sw.WriteLine(Mid(frm_main.type, 1, 1) & "|" & My.Application.Info.Version.ToString & "|S|" & Replace(con_login, "c", "") & "|" & Date.Now.ToString("yyyyMMdd hhmmss"))
+                    sw.WriteLine(Mid(frm_main.type, 1, 1) & "|" & My.Application.Info.Version.ToString & "|S|" & Replace(con_login, "c", "") & "|" & Date.Now.ToString("yyyyMMdd HHmmss"))
                     sw.Close()
 
                     If FtpConnection1.IsConnected = True Then
@@ -316,7 +316,7 @@ Partial Public Class frm_pedido
         End If
         If File.Exists(lista(contImg)) = True Then
             Dim imagen As New FileStream(lista(contImg), FileMode.Open, FileAccess.Read)
-            pic_publi1.Image = Image.FromStream(imagen)
+            pic_publi1.Image = New Bitmap(Image.FromStream(imagen))
             imagen.Close()
         End If
         contImg = contImg + 1

@@ -56,7 +56,7 @@ Partial Public Class frm_pedido
             If flagt = True Then
                 If System.IO.File.Exists(lista(contImg)) = True Then
                     Dim f1 As System.IO.FileStream = New System.IO.FileStream(lista(contImg), System.IO.FileMode.Open, System.IO.FileAccess.Read)
-                    pic_publi1.Image = System.Drawing.Image.FromStream(f1)
+                    pic_publi1.Image = New System.Drawing.Bitmap(System.Drawing.Image.FromStream(f1))
                     f1.Close()
                 End If
 
@@ -75,7 +75,7 @@ Partial Public Class frm_pedido
 
             If System.IO.File.Exists(AppDomain.CurrentDomain.BaseDirectory & "Info\fija.jpg") = True Then
                 Dim f2 As System.IO.FileStream = New System.IO.FileStream(AppDomain.CurrentDomain.BaseDirectory & "Info\fija.jpg", System.IO.FileMode.Open, System.IO.FileAccess.Read)
-                pic_publi2.Image = System.Drawing.Image.FromStream(f2)
+                pic_publi2.Image = New System.Drawing.Bitmap(System.Drawing.Image.FromStream(f2))
                 f2.Close()
             Else
                 pic_publi2.Image = System.Drawing.Image.FromFile(AppDomain.CurrentDomain.BaseDirectory & "Info\nopubli.png")

@@ -673,8 +673,8 @@ Partial Public Class frm_pedido
                                          & " Inner Join lineas On productos.pro_lin = lineas.lin_id" _
                                          & " Where " & SQL_C _
                                          & " And productos.pro_cant > Iif(Isnull(pedidos.ped_cant), 0, -1)" _
-                                         & " And (lineas.lin_descrip = ?" _
-                                         & " And productos.pro_descrip Like ?" _
+                                         & " And (lineas.lin_descrip = ?)" _
+                                         & " And (productos.pro_descrip Like ?" _
                                          & " Or productos.pro_id = ?" _
                                          & " Or productos.pro_ean = ?)" _
                                          & " Order By Iif(IsNumeric(Mid(productos.pro_descrip, 1, 1)) = 1, 'zz' + productos.pro_descrip, productos.pro_descrip)"
@@ -689,8 +689,8 @@ Partial Public Class frm_pedido
                                          & " Inner Join lineas On productos.pro_lin = lineas.lin_id" _
                                          & " Where " & SQL_C _
                                          & " And productos.pro_cant > Iif(Isnull(pedidos.ped_cant), 0, -1)" _
-                                         & " And (lineas.lin_descrip = ?" _
-                                         & " And productos.pro_descrip Like ?" _
+                                         & " And (lineas.lin_descrip = ?)" _
+                                         & " And (productos.pro_descrip Like ?" _
                                          & " Or productos.pro_id = ?" _
                                          & " Or productos.pro_ean = ?)" _
                                          & " Order By Iif(IsNumeric(Mid(productos.pro_descrip, 1, 1)) = 1, 'zz' + productos.pro_descrip, productos.pro_descrip)"
@@ -721,8 +721,8 @@ Partial Public Class frm_pedido
                                          & " Inner Join lineas On productos.pro_lin = lineas.lin_id" _
                                          & " Where " & SQL_C _
                                          & " And productos.pro_cant > Iif(Isnull(pedidos.ped_cant), 0, -1)" _
-                                         & " And (lineas.lin_descrip = ?" _
-                                         & " And productos.pro_descrip Like ?" _
+                                         & " And (lineas.lin_descrip = ?)" _
+                                         & " And (productos.pro_descrip Like ?" _
                                          & " Or productos.pro_id = ?" _
                                          & " Or productos.pro_ean = ?)" _
                                          & " Order By Iif(IsNumeric(Mid(productos.pro_descrip, 1, 1)) = 1, 'zz' + productos.pro_descrip, productos.pro_descrip)"
@@ -737,8 +737,8 @@ Partial Public Class frm_pedido
                                          & " Inner Join lineas On productos.pro_lin = lineas.lin_id" _
                                          & " Where " & SQL_C _
                                          & " And productos.pro_cant > Iif(Isnull(pedidos.ped_cant), 0, -1)" _
-                                         & " And (lineas.lin_descrip = ?" _
-                                         & " And productos.pro_descrip Like ?" _
+                                         & " And (lineas.lin_descrip = ?)" _
+                                         & " And (productos.pro_descrip Like ?" _
                                          & " Or productos.pro_id = ?" _
                                          & " Or productos.pro_ean = ?)" _
                                          & " Order By Iif(IsNumeric(Mid(productos.pro_descrip, 1, 1)) = 1, 'zz' + productos.pro_descrip, productos.pro_descrip)"

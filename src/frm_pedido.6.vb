@@ -14,8 +14,8 @@ Partial Public Class frm_pedido
     ''' </summary>
     Public Function existencia(ByVal ped As Integer, ByVal act As Integer, ByVal min As Integer, ByVal max As Integer, ByVal mul As Integer, ByVal producto As String, ByVal um As String, ByVal fila As Integer) As Object
         Dim ok_control, ok_maximo, ok_multiplo As Boolean
-        ' Detached so the writes to column 0 below do not trigger cell formatting; the
-        ' controlled-limit jump to verificar skips the re-attach.
+        ' Detached so the writes to column 0 below do not trigger cell formatting; it is attached
+        ' again before each way out to verificar.
         RemoveHandler dg_productos.CellFormatting, AddressOf dg_productos_CellFormatting
         Dim cant_controlada As Integer
         Dim ok_minimo As Boolean
@@ -82,6 +82,7 @@ Partial Public Class frm_pedido
                         End If
                         ' Leaves ok_maximo and ok_multiplo False, so this path always returns
                         ' False. The Using block still disposes the connection.
+                        AddHandler dg_productos.CellFormatting, AddressOf dg_productos_CellFormatting
                         GoTo verificar
                     End If
                 Else

@@ -224,8 +224,8 @@ Partial Public Class frm_pedido
         If dg_productos.Rows(e.RowIndex).Cells(0).Value.ToString <> "" And dg_productos.Rows(e.RowIndex).Cells(0).Value.ToString <> "0" Then
             dg_productos.Rows(e.RowIndex).Cells(e.ColumnIndex).Style.ForeColor = Color.DeepSkyBlue
             dg_productos.Rows(e.RowIndex).Cells(e.ColumnIndex).Style.Font = New Drawing.Font(dg_productos.DefaultCellStyle.Font, FontStyle.Bold)
-            ' Under Option Compare Text, stock is compared as text, not as a number.
-            If dg_productos.Rows(e.RowIndex).Cells(3).Value.ToString < "0" Then
+            ' Stock is compared as a number, so a negative stock shows as a shortage.
+            If Val(dg_productos.Rows(e.RowIndex).Cells(3).Value.ToString) < 0 Then
                 dg_productos.Rows(e.RowIndex).Cells(3).Style.ForeColor = Color.OrangeRed
             Else
                 dg_productos.Rows(e.RowIndex).Cells(3).Style.ForeColor = Color.DeepSkyBlue
@@ -233,9 +233,9 @@ Partial Public Class frm_pedido
         Else
             dg_productos.Rows(e.RowIndex).Cells(e.ColumnIndex).Style.ForeColor = Color.Black
             dg_productos.Rows(e.RowIndex).Cells(e.ColumnIndex).Style.Font = New Drawing.Font(dg_productos.DefaultCellStyle.Font, FontStyle.Regular)
-            ' The stock cell's colour is only reset when it sorts above "0". Otherwise it keeps
+            ' The stock cell's colour is only reset when the stock is above 0. Otherwise it keeps
             ' the colour set earlier.
-            If dg_productos.Rows(e.RowIndex).Cells(3).Value.ToString > "0" Then
+            If Val(dg_productos.Rows(e.RowIndex).Cells(3).Value.ToString) > 0 Then
                 dg_productos.Rows(e.RowIndex).Cells(3).Style.ForeColor = Color.Black
                 dg_productos.Rows(e.RowIndex).Cells(3).Style.Font = New Drawing.Font(dg_productos.DefaultCellStyle.Font, FontStyle.Regular)
             End If

@@ -36,9 +36,9 @@ Partial Public Class frm_pedido
                         Me.dg_rechazo.Rows.Add(prod, "", Trim$(Mid(linea_pedido, separa + 1)), "Cantidad incorrecta")
                         Me.btn_rechazo.Enabled = True
                     Else
-                        ' Quantities above 30000 are rejected. This keeps accepted quantities
-                        ' inside the Int16 range that calculo converts them to.
-                        If Trim$(Mid(linea_pedido, separa + 1)) > 30000 Then
+                        ' Quantities above 30000 or below 1 are rejected. This keeps accepted
+                        ' quantities inside the Int16 range that calculo converts them to.
+                        If Trim$(Mid(linea_pedido, separa + 1)) > 30000 Or Trim$(Mid(linea_pedido, separa + 1)) < 1 Then
                             Me.dg_rechazo.Rows.Add(prod, "", Trim$(Mid(linea_pedido, separa + 1)), "Cantidad incorrecta")
                             Me.btn_rechazo.Enabled = True
                         Else
@@ -344,10 +344,10 @@ Partial Public Class frm_pedido
     Private Sub btn_generar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_generar.Click
         ' The export file name is built from the loaded file's name. For example, pedido.txt
         ' becomes pedidoFALLA.txt.
-        Me.ultautoped = Replace(Me.ultautoped, ".txt", "", 1, -1, CompareMethod.Text) & "FALLA.txt"
+        Dim falla As String = Replace(Me.ultautoped, ".txt", "", 1, -1, CompareMethod.Text) & "FALLA.txt"
         Dim linea As String
         ' Encoding.ASCII writes any character outside ASCII as '?'.
-        Dim escribe_rechazado As StreamWriter = New StreamWriter(Me.ultautoped, False, System.Text.Encoding.ASCII)
+        Dim escribe_rechazado As StreamWriter = New StreamWriter(falla, False, System.Text.Encoding.ASCII)
         linea = ""
         linea = "Código" & vbTab & "Producto" & vbTab & "Cantidad" & vbTab & "Observaciones"
         escribe_rechazado.WriteLine(linea)

@@ -233,9 +233,9 @@ Partial Public Class frm_pedido
                 ' "La", so that message layout must not change.
                 fecha1 = CDate(frm_main.tsl_fecha.Text.Substring(57))
                 fecha2 = fecha1.AddMinutes(5)
-                ' Only hour and minute are compared, as "hhmm" text. For a refresh at 10:02 the
-                ' limit is 10:07, and the prompt fires once "1008" or later is reached.
-                If fecha2.ToString("hhmm") < Date.Now.ToString("hhmm") Then
+                ' Compared as dates. For a refresh at 10:02 the limit is 10:07, and the prompt
+                ' fires once that time has passed.
+                If fecha2 < Date.Now Then
                     ' The flag is raised before the modal prompt because the timer keeps ticking
                     ' while the message box pumps messages; without it each tick would stack
                     ' another prompt.
