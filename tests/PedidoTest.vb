@@ -26,6 +26,14 @@ Public Class PedidoTest
         Return ped.dg_productos.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(1).Value)).ToArray()
     End Function
 
+    ' A click on the cell through the grid's own mouse events.
+    Private Sub Pulsar(ByVal columna As Integer, ByVal fila As Integer)
+        Dim r = ped.dg_productos.GetCellDisplayRectangle(columna, fila, False)
+        Dim m As New MouseEventArgs(MouseButtons.Left, 1, r.X + 5, r.Y + 5, 0)
+        Disparar(ped.dg_productos, "MouseDown", m)
+        Disparar(ped.dg_productos, "MouseUp", m)
+    End Sub
+
     Private Sub Pedir(ByVal producto As String, ByVal cantidad As Object)
         Dim fila = Array.IndexOf(Productos(), producto)
         ped.dg_productos.Rows(fila).Cells(0).Value = cantidad
@@ -216,10 +224,7 @@ Public Class PedidoTest
         Pedir("P1", 3)
         ped.dg_productos.Focus()
         ped.dg_productos.CurrentCell = ped.dg_productos.Rows(2).Cells(0)
-        Dim r = ped.dg_productos.GetCellDisplayRectangle(2, 0, False)
-        Dim m As New MouseEventArgs(MouseButtons.Left, 1, r.X + 5, r.Y + 5, 0)
-        Disparar(ped.dg_productos, "MouseDown", m)
-        Disparar(ped.dg_productos, "MouseUp", m)
+        Pulsar(2, 0)
         ped.dg_productos.EditingControl.Text = "2"
         ped.dg_productos.EndEdit()
         Assert.That(Valor("Select group_concat(ped_prod || ':' || ped_cant) From pedidos"), [Is].EqualTo("P1:3,P3:2"))
@@ -233,10 +238,7 @@ Public Class PedidoTest
         ped.dg_productos.BeginEdit(True)
         ped.dg_productos.EditingControl.Text = "2"
         Disparar(ped.dg_productos, "KeyDown", New KeyEventArgs(Keys.Enter))
-        Dim r = ped.dg_productos.GetCellDisplayRectangle(0, 2, False)
-        Dim m As New MouseEventArgs(MouseButtons.Left, 1, r.X + 5, r.Y + 5, 0)
-        Disparar(ped.dg_productos, "MouseDown", m)
-        Disparar(ped.dg_productos, "MouseUp", m)
+        Pulsar(0, 2)
         ped.dg_productos.EditingControl.Text = "3"
         ped.dg_productos.EndEdit()
         Assert.That(Valor("Select group_concat(ped_prod || ':' || ped_cant) From (Select * From pedidos Order By ped_prod)"), [Is].EqualTo("P1:3,P3:2"))
