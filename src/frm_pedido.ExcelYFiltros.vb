@@ -227,7 +227,7 @@ Partial Public Class frm_pedido
 
     Private Sub Timer2_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer2.Tick
         Dim fecha1, fecha2 As Date
-        If veintemin = False Then
+        If cincomin = False Then
             If frm_main.tsl_fecha.Text.Substring(0, 2) = "La" Then
                 ' The refresh time is read from character 57 onward of a status text starting with
                 ' "La", so that message layout must not change.
@@ -239,12 +239,12 @@ Partial Public Class frm_pedido
                     ' The flag is raised before the modal prompt because the timer keeps ticking
                     ' while the message box pumps messages; without it each tick would stack
                     ' another prompt.
-                    veintemin = True
+                    cincomin = True
                     If MessageBox.Show("Han pasado más de 5 min desde que actualizó el inventario." & Chr(13) & "Recuerde que pueden haber variaciones en las existencias." & Chr(13) & "Su pedido no se compromete hasta tanto sea enviado y procesado." & Chr(13) & "¿Desea actualizar el inventario ahora?", "Carga de pedidos", MessageBoxButtons.YesNo, MessageBoxIcon.Warning) = Windows.Forms.DialogResult.Yes Then
                         frm_main.actuinvent(True, True)
                     End If
                     ' Cleared after the prompt, so the reminder can fire again on a later tick.
-                    veintemin = False
+                    cincomin = False
                 End If
             End If
         End If

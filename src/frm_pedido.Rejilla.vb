@@ -50,20 +50,20 @@ Partial Public Class frm_pedido
                         ' stock was already restored above, so nothing else needs undoing.
                         If dg_productos.Rows(e.RowIndex).Cells(0).Value.ToString = "" Then
                             sql = "Delete * From pedidos Where ped_prod = ? And ped_cli = " & frm_main.cliente & " And ped_numero = ?"
-                            Dim cmd20 As OleDbCommand = New OleDbCommand(sql, Connection, tr)
-                            cmd20.Parameters.AddWithValue("@ped_prod", dg_productos.Rows(e.RowIndex).Cells(1).Value.ToString)
-                            cmd20.Parameters.AddWithValue("@ped_numero", txt_pedido.Text)
-                            cmd20.ExecuteNonQuery()
-                            cmd20 = Nothing
+                            Dim cmd_borrar As OleDbCommand = New OleDbCommand(sql, Connection, tr)
+                            cmd_borrar.Parameters.AddWithValue("@ped_prod", dg_productos.Rows(e.RowIndex).Cells(1).Value.ToString)
+                            cmd_borrar.Parameters.AddWithValue("@ped_numero", txt_pedido.Text)
+                            cmd_borrar.ExecuteNonQuery()
+                            cmd_borrar = Nothing
                             dg_productos.Rows(e.RowIndex).Cells(0).Value = DBNull.Value
                             dg_productos.Rows(e.RowIndex).Cells(8).Value = DBNull.Value
                         ElseIf dg_productos.Rows(e.RowIndex).Cells(0).Value = "0" Then
                             sql = "Delete * From pedidos Where ped_prod = ? And ped_cli = " & frm_main.cliente & " And ped_numero = ?"
-                            Dim cmd20 As OleDbCommand = New OleDbCommand(sql, Connection, tr)
-                            cmd20.Parameters.AddWithValue("@ped_prod", dg_productos.Rows(e.RowIndex).Cells(1).Value.ToString)
-                            cmd20.Parameters.AddWithValue("@ped_numero", txt_pedido.Text)
-                            cmd20.ExecuteNonQuery()
-                            cmd20 = Nothing
+                            Dim cmd_borrar As OleDbCommand = New OleDbCommand(sql, Connection, tr)
+                            cmd_borrar.Parameters.AddWithValue("@ped_prod", dg_productos.Rows(e.RowIndex).Cells(1).Value.ToString)
+                            cmd_borrar.Parameters.AddWithValue("@ped_numero", txt_pedido.Text)
+                            cmd_borrar.ExecuteNonQuery()
+                            cmd_borrar = Nothing
                             dg_productos.Rows(e.RowIndex).Cells(0).Value = DBNull.Value
                             dg_productos.Rows(e.RowIndex).Cells(8).Value = DBNull.Value
                         Else
@@ -81,18 +81,18 @@ Partial Public Class frm_pedido
                                 sql = "Update pedidos Set ped_cant = ?, ped_precio = ?, ped_total = ?, ped_pp = ?, ped_iva = ?" & _
                                         " Where ped_prod = ? And ped_cli = " & frm_main.cliente & " And ped_numero = ?"
 
-                                Dim cmd24 As OleDbCommand = New OleDbCommand(sql, Connection, tr)
+                                Dim cmd_actualizar As OleDbCommand = New OleDbCommand(sql, Connection, tr)
                                 ' Positional parameter order: ped_cant, the four amounts, then
                                 ' ped_prod and ped_numero, matching the "?" markers.
-                                cmd24.Parameters.AddWithValue("@ped_cant", Convert.ToInt32(dg_productos.Rows(e.RowIndex).Cells(0).Value))
-                                cmd24.Parameters.AddWithValue("@ped_precio", Convert.ToDouble(dg_productos.Rows(e.RowIndex).Cells(5).Value.ToString))
-                                cmd24.Parameters.AddWithValue("@ped_total", (Convert.ToDouble(dg_productos.Rows(e.RowIndex).Cells(5).Value.ToString) * Convert.ToInt16(dg_productos.Rows(e.RowIndex).Cells(0).Value)))
-                                cmd24.Parameters.AddWithValue("@ped_pp", (Convert.ToDouble(dg_productos.Rows(e.RowIndex).Cells(5).Value.ToString) * Convert.ToInt16(dg_productos.Rows(e.RowIndex).Cells(0).Value) * (con_dpp / 100)))
-                                cmd24.Parameters.AddWithValue("@ped_iva", ((Convert.ToDouble(dg_productos.Rows(e.RowIndex).Cells(5).Value.ToString) * Convert.ToInt16(dg_productos.Rows(e.RowIndex).Cells(0).Value)) - (Convert.ToDouble(dg_productos.Rows(e.RowIndex).Cells(5).Value.ToString) * Convert.ToInt16(dg_productos.Rows(e.RowIndex).Cells(0).Value) * (con_dpp / 100))) * (CType(dg_productos.Rows(e.RowIndex).Cells(10).Value.ToString, Double) / 100))
-                                cmd24.Parameters.AddWithValue("@ped_prod", dg_productos.Rows(e.RowIndex).Cells(1).Value.ToString)
-                                cmd24.Parameters.AddWithValue("@ped_numero", txt_pedido.Text)
-                                cmd24.ExecuteNonQuery()
-                                cmd24 = Nothing
+                                cmd_actualizar.Parameters.AddWithValue("@ped_cant", Convert.ToInt32(dg_productos.Rows(e.RowIndex).Cells(0).Value))
+                                cmd_actualizar.Parameters.AddWithValue("@ped_precio", Convert.ToDouble(dg_productos.Rows(e.RowIndex).Cells(5).Value.ToString))
+                                cmd_actualizar.Parameters.AddWithValue("@ped_total", (Convert.ToDouble(dg_productos.Rows(e.RowIndex).Cells(5).Value.ToString) * Convert.ToInt16(dg_productos.Rows(e.RowIndex).Cells(0).Value)))
+                                cmd_actualizar.Parameters.AddWithValue("@ped_pp", (Convert.ToDouble(dg_productos.Rows(e.RowIndex).Cells(5).Value.ToString) * Convert.ToInt16(dg_productos.Rows(e.RowIndex).Cells(0).Value) * (con_dpp / 100)))
+                                cmd_actualizar.Parameters.AddWithValue("@ped_iva", ((Convert.ToDouble(dg_productos.Rows(e.RowIndex).Cells(5).Value.ToString) * Convert.ToInt16(dg_productos.Rows(e.RowIndex).Cells(0).Value)) - (Convert.ToDouble(dg_productos.Rows(e.RowIndex).Cells(5).Value.ToString) * Convert.ToInt16(dg_productos.Rows(e.RowIndex).Cells(0).Value) * (con_dpp / 100))) * (CType(dg_productos.Rows(e.RowIndex).Cells(10).Value.ToString, Double) / 100))
+                                cmd_actualizar.Parameters.AddWithValue("@ped_prod", dg_productos.Rows(e.RowIndex).Cells(1).Value.ToString)
+                                cmd_actualizar.Parameters.AddWithValue("@ped_numero", txt_pedido.Text)
+                                cmd_actualizar.ExecuteNonQuery()
+                                cmd_actualizar = Nothing
 
                                 dg_productos.Rows(e.RowIndex).Cells(3).Value -= dg_productos.Rows(e.RowIndex).Cells(0).Value
                                 dg_productos.Rows(e.RowIndex).Cells(8).Value = dg_productos.Rows(e.RowIndex).Cells(6).Value * dg_productos.Rows(e.RowIndex).Cells(0).Value
@@ -103,10 +103,10 @@ Partial Public Class frm_pedido
                                 dg_productos.Rows(e.RowIndex).Cells(0).Value = cant
 
                                 sql = "Update productos Set pro_cant = pro_cant - " & cant & " Where pro_id = ?"
-                                Dim cmd22 As OleDbCommand = New OleDbCommand(sql, Connection, tr)
-                                cmd22.Parameters.AddWithValue("@pro_id", dg_productos.Rows(e.RowIndex).Cells(1).Value.ToString)
-                                cmd22.ExecuteNonQuery()
-                                cmd22 = Nothing
+                                Dim cmd_restar As OleDbCommand = New OleDbCommand(sql, Connection, tr)
+                                cmd_restar.Parameters.AddWithValue("@pro_id", dg_productos.Rows(e.RowIndex).Cells(1).Value.ToString)
+                                cmd_restar.ExecuteNonQuery()
+                                cmd_restar = Nothing
 
                                 dg_productos.Rows(e.RowIndex).Cells(3).Value -= cant
 
@@ -158,17 +158,17 @@ Partial Public Class frm_pedido
                                 sql &= d.ToString("dd/MM/yyyy HH:mm:ss") & "', " &
                                         "Null, " & _
                                         "0, " & inactivo & ")"
-                                Dim cmd2_ As OleDbCommand = New OleDbCommand(sql, Connection, tr)
-                                cmd2_.Parameters.AddWithValue("@ped_numero", txt_pedido.Text)
-                                cmd2_.Parameters.AddWithValue("@ped_prod", dg_productos.Rows(e.RowIndex).Cells(1).Value.ToString)
-                                cmd2_.Parameters.AddWithValue("@ped_descrip", dg_productos.Rows(e.RowIndex).Cells(2).Value.ToString)
-                                cmd2_.Parameters.AddWithValue("@ped_cant", Convert.ToInt32(dg_productos.Rows(e.RowIndex).Cells(0).Value))
-                                cmd2_.Parameters.AddWithValue("@ped_precio", Convert.ToDouble(dg_productos.Rows(e.RowIndex).Cells(5).Value.ToString))
-                                cmd2_.Parameters.AddWithValue("@ped_total", (Convert.ToDouble(dg_productos.Rows(e.RowIndex).Cells(5).Value.ToString) * Convert.ToInt16(dg_productos.Rows(e.RowIndex).Cells(0).Value)))
-                                cmd2_.Parameters.AddWithValue("@ped_pp", (Convert.ToDouble(dg_productos.Rows(e.RowIndex).Cells(5).Value.ToString) * Convert.ToInt16(dg_productos.Rows(e.RowIndex).Cells(0).Value) * (con_dpp / 100)))
-                                cmd2_.Parameters.AddWithValue("@ped_iva", ((Convert.ToDouble(dg_productos.Rows(e.RowIndex).Cells(5).Value.ToString) * Convert.ToInt16(dg_productos.Rows(e.RowIndex).Cells(0).Value)) - (Convert.ToDouble(dg_productos.Rows(e.RowIndex).Cells(5).Value.ToString) * Convert.ToInt16(dg_productos.Rows(e.RowIndex).Cells(0).Value) * (con_dpp / 100))) * (CType(dg_productos.Rows(e.RowIndex).Cells(10).Value.ToString, Double) / 100))
-                                cmd2_.ExecuteNonQuery()
-                                cmd2_ = Nothing
+                                Dim cmd_insertar As OleDbCommand = New OleDbCommand(sql, Connection, tr)
+                                cmd_insertar.Parameters.AddWithValue("@ped_numero", txt_pedido.Text)
+                                cmd_insertar.Parameters.AddWithValue("@ped_prod", dg_productos.Rows(e.RowIndex).Cells(1).Value.ToString)
+                                cmd_insertar.Parameters.AddWithValue("@ped_descrip", dg_productos.Rows(e.RowIndex).Cells(2).Value.ToString)
+                                cmd_insertar.Parameters.AddWithValue("@ped_cant", Convert.ToInt32(dg_productos.Rows(e.RowIndex).Cells(0).Value))
+                                cmd_insertar.Parameters.AddWithValue("@ped_precio", Convert.ToDouble(dg_productos.Rows(e.RowIndex).Cells(5).Value.ToString))
+                                cmd_insertar.Parameters.AddWithValue("@ped_total", (Convert.ToDouble(dg_productos.Rows(e.RowIndex).Cells(5).Value.ToString) * Convert.ToInt16(dg_productos.Rows(e.RowIndex).Cells(0).Value)))
+                                cmd_insertar.Parameters.AddWithValue("@ped_pp", (Convert.ToDouble(dg_productos.Rows(e.RowIndex).Cells(5).Value.ToString) * Convert.ToInt16(dg_productos.Rows(e.RowIndex).Cells(0).Value) * (con_dpp / 100)))
+                                cmd_insertar.Parameters.AddWithValue("@ped_iva", ((Convert.ToDouble(dg_productos.Rows(e.RowIndex).Cells(5).Value.ToString) * Convert.ToInt16(dg_productos.Rows(e.RowIndex).Cells(0).Value)) - (Convert.ToDouble(dg_productos.Rows(e.RowIndex).Cells(5).Value.ToString) * Convert.ToInt16(dg_productos.Rows(e.RowIndex).Cells(0).Value) * (con_dpp / 100))) * (CType(dg_productos.Rows(e.RowIndex).Cells(10).Value.ToString, Double) / 100))
+                                cmd_insertar.ExecuteNonQuery()
+                                cmd_insertar = Nothing
 
                                 dg_productos.Rows(e.RowIndex).Cells(3).Value -= dg_productos.Rows(e.RowIndex).Cells(0).Value
                                 dg_productos.Rows(e.RowIndex).Cells(8).Value = dg_productos.Rows(e.RowIndex).Cells(6).Value * dg_productos.Rows(e.RowIndex).Cells(0).Value

@@ -27,7 +27,7 @@ Partial Public Class frm_pedido
     ''' Unlike the other flags, unidcero starts out True.
     ''' </summary>
     Dim unidcero As Boolean = True
-    Dim veintemin As Boolean = False
+    Dim cincomin As Boolean = False
 #End Region
 
     ''' <summary>
