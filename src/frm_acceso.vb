@@ -68,7 +68,7 @@ Public Class frm_acceso
     Private Sub txt_server_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txt_server.KeyDown
         ' Enter moves focus through the fields in this order: server, passive flag, then the four
         ' folders, then Modificar.
-        If e.KeyValue = 13 Then
+        If e.KeyValue = Keys.Enter Then
             Me.chk_pasivo.Focus()
         End If
     End Sub
@@ -88,7 +88,7 @@ Public Class frm_acceso
         Me.txt_dirinv.SelectAll()
     End Sub
     Private Sub txt_dirinv_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txt_dirinv.KeyDown
-        If e.KeyValue = 13 Then
+        If e.KeyValue = Keys.Enter Then
             Me.txt_dirped.Focus()
         End If
     End Sub
@@ -104,7 +104,7 @@ Public Class frm_acceso
         Me.txt_dirped.SelectAll()
     End Sub
     Private Sub txt_dirped_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txt_dirped.KeyDown
-        If e.KeyValue = 13 Then
+        If e.KeyValue = Keys.Enter Then
             Me.txt_dirfac.Focus()
         End If
     End Sub
@@ -118,7 +118,7 @@ Public Class frm_acceso
         Me.txt_dirfac.SelectAll()
     End Sub
     Private Sub txt_dirfac_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txt_dirfac.KeyDown
-        If e.KeyValue = 13 Then
+        If e.KeyValue = Keys.Enter Then
             Me.txt_dirfal.Focus()
         End If
     End Sub
@@ -132,7 +132,7 @@ Public Class frm_acceso
         Me.txt_dirfal.SelectAll()
     End Sub
     Private Sub txt_dirfal_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txt_dirfal.KeyDown
-        If e.KeyValue = 13 Then
+        If e.KeyValue = Keys.Enter Then
             Me.btn_up.Focus()
         End If
     End Sub

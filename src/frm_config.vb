@@ -155,9 +155,6 @@ Public Class frm_config
 
     Private Sub btn_add_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_add.Click
         Try
-            Dim tabla As String = ""
-            Dim vez As Integer = 0
-            Dim vez1 As Integer = 0
             Dim objcmd As OleDb.OleDbCommand = Nothing
             Dim strsql As String
 
@@ -241,9 +238,6 @@ Public Class frm_config
 
     Private Sub btn_up_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_up.Click
         Try
-            Dim tabla As String = ""
-            Dim vez As Integer = 0
-            Dim vez1 As Integer = 0
             Dim objcmd As OleDb.OleDbCommand = Nothing
             Dim strsql As String
             If txt_nombre.Text = "" Or txt_login.Text = "" Or txt_pass.Text = "" Or txt_dpp.Text = "" Or txt_nroinstal.Text = "" Or txt_corre.Text = "" Then

@@ -201,7 +201,7 @@ Public Class frm_conpedido
                 Dim dr As DataRow
                 If ds.Tables.Count > 0 Then
                     If ds.Tables(0).Rows.Count > 0 Then
-                        Dim i As New Integer
+                        Dim i As Integer
                         For i = 0 To ds.Tables(0).Rows.Count - 1
                             dr = ds.Tables(0).Rows(i)
                             ' A null ped_fcre makes CDate throw. The catch below then ends the

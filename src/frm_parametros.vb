@@ -20,7 +20,6 @@ Public Class frm_parametros
 
     Private Sub frm_parametros_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' Reset on every close, whether from Salir, Escape or the window button.
-        frm_main.openParam = False
         Try
             frm_main.openParam = False
         Catch ex As Exception

@@ -279,10 +279,10 @@ Partial Public Class frm_pedido
                         ' Same positional order as the ? marks: the quantity and the four amounts,
                         ' then product and order number.
                         cms.Parameters.AddWithValue("@cant", cant)
-                        cms.Parameters.AddWithValue("@precio", Convert.ToDouble(precio))
-                        cms.Parameters.AddWithValue("@total", Convert.ToDouble(precio * Convert.ToInt16(cant)))
-                        cms.Parameters.AddWithValue("@pp", Convert.ToDouble((precio * Convert.ToInt16(cant)) * (Me.con_dpp / 100)))
-                        cms.Parameters.AddWithValue("@iva", Convert.ToDouble(((precio * Convert.ToInt16(cant)) - ((precio * Convert.ToInt16(cant)) * (Me.con_dpp / 100))) * (pctiva / 100)))
+                        cms.Parameters.AddWithValue("@precio", precio)
+                        cms.Parameters.AddWithValue("@total", precio * Convert.ToInt16(cant))
+                        cms.Parameters.AddWithValue("@pp", (precio * Convert.ToInt16(cant)) * (Me.con_dpp / 100))
+                        cms.Parameters.AddWithValue("@iva", ((precio * Convert.ToInt16(cant)) - ((precio * Convert.ToInt16(cant)) * (Me.con_dpp / 100))) * (pctiva / 100))
                         cms.Parameters.AddWithValue("@prod", prod)
                         cms.Parameters.AddWithValue("@numero", Me.txt_pedido.Text)
                         cms.ExecuteNonQuery()
@@ -311,10 +311,10 @@ Partial Public Class frm_pedido
                         ' If the description lookup found nothing, an empty description is stored.
                         cms.Parameters.AddWithValue("@descrip", If(descrip, ""))
                         cms.Parameters.AddWithValue("@cant", cant)
-                        cms.Parameters.AddWithValue("@precio", Convert.ToDouble(precio))
-                        cms.Parameters.AddWithValue("@total", Convert.ToDouble(precio * Convert.ToInt16(cant)))
-                        cms.Parameters.AddWithValue("@pp", Convert.ToDouble((precio * Convert.ToInt16(cant)) * (Me.con_dpp / 100)))
-                        cms.Parameters.AddWithValue("@iva", Convert.ToDouble(((precio * Convert.ToInt16(cant)) - ((precio * Convert.ToInt16(cant)) * (Me.con_dpp / 100))) * (pctiva / 100)))
+                        cms.Parameters.AddWithValue("@precio", precio)
+                        cms.Parameters.AddWithValue("@total", precio * Convert.ToInt16(cant))
+                        cms.Parameters.AddWithValue("@pp", (precio * Convert.ToInt16(cant)) * (Me.con_dpp / 100))
+                        cms.Parameters.AddWithValue("@iva", ((precio * Convert.ToInt16(cant)) - ((precio * Convert.ToInt16(cant)) * (Me.con_dpp / 100))) * (pctiva / 100))
                         cms.ExecuteNonQuery()
                         cms = Nothing
                     End If

@@ -24,7 +24,6 @@ Partial Public Class frm_pedido
 
                 con.Open()
 
-                cmd = New OleDbCommand
                 str_select = "Select con_corre From config Where con_id = ?"
                 cmd = New OleDbCommand(str_select, con)
                 cmd.Parameters.AddWithValue("?", frm_main.cliente)
@@ -151,7 +150,6 @@ Partial Public Class frm_pedido
                 Dim celda As DataGridViewCell
                 Dim imag_url As String
                 Dim path As String
-                Dim path2 As String
 
                 celda = dg_productos.CurrentCell
                 ' With no product listed there is no picture to show.
@@ -176,7 +174,6 @@ Partial Public Class frm_pedido
                     End Try
                 Else
                     Try
-                        path2 = PictureBox1.ImageLocation
                         If PictureBox1.Visible Then
                             Timer3.Enabled = False
                             Me.PictureBox1.Visible = False
